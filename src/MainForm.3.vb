@@ -1,0 +1,7 @@
+Imports Microsoft.Office.Interop
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+
+End Class
