@@ -38,13 +38,13 @@ Public Class FullscreenForm
     ''' the import.
     ''' </summary>
     Private Structure SHFILEOPSTRUCT
-        Dim hwnd As Integer
+        Dim hwnd As IntPtr
         Dim wFunc As Integer
         Dim pFrom As String
         Dim pTo As String
         Dim fFlags As Short
         Dim fAnyOperationsAborted As Boolean
-        Dim hNameMappings As Integer
+        Dim hNameMappings As IntPtr
         Dim lpszProgressTitle As String
     End Structure
     ''' <summary>
@@ -202,7 +202,7 @@ Public Class FullscreenForm
 
 
         ' For RAW File Support
-        RawFullFileName = RawPath & "\" & IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat
+        RawFullFileName = GetRealFileName(Path.Combine(RawPath, IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat))
         ' RawFullFileName, built just above, must already name the RAW file for the new
         ' CurrentFile, because ShowStatus checks whether it exists.
         Call ShowStatus()
@@ -501,11 +501,11 @@ Public Class FullscreenForm
                 If Conf = 1 Then
 
                     Cursor.Hide()
-                    ' Substring from the last backslash keeps that backslash, so RootPath
+                    ' Substring from the last separator keeps that separator, so RootPath
                     ' "C:\Photos\Trip" with mode "Copy" gives MyPicturesFolder & CopyFolder &
-                    ' "\Trip [Copy]". RootPath must contain a backslash, because otherwise
+                    ' "\Trip [Copy]". RootPath must contain a separator, because otherwise
                     ' LastIndexOf gives -1 and Substring throws.
-                    DirectoryName = MyPicturesFolder & CopyFolder & RootPath.Substring(RootPath.LastIndexOf("\")) & " [" & ProcessingMode & "]"
+                    DirectoryName = MyPicturesFolder & CopyFolder & RootPath.Substring(RootPath.LastIndexOf(Path.DirectorySeparatorChar)) & " [" & ProcessingMode & "]"
                     TopInfoBar.Text = "Processing. . . (Press ""Q"" To Quit)"
                     TopInfoBar.Visible = True
 
@@ -523,7 +523,7 @@ Public Class FullscreenForm
                         End Try
                     End If
 
-                    DirectoryName &= "\"
+                    DirectoryName &= Path.DirectorySeparatorChar
 
                     For j = 0 To MaxIndex
                         If StatusArray(j) Then
@@ -684,8 +684,8 @@ Public Class FullscreenForm
                             Update()
                             OpenNewFolderFS = True
                             ImagePictureBox.Image.Dispose()
-                            RootPath = DirectoryName.TrimEnd("\"c)
-                            FilteredFiles = Directory.GetFiles(RootPath & "\", "*" & ProcessingFiletype)
+                            RootPath = DirectoryName.TrimEnd(Path.DirectorySeparatorChar)
+                            FilteredFiles = GetFolderFiles(RootPath, "*" & ProcessingFiletype)
                             CurrentFile = FilteredFiles(0)
                             Directory.SetCurrentDirectory(RootPath)
                             Close()
@@ -1990,7 +1990,7 @@ Public Class FullscreenForm
         Dim DeletedFileFlag As Boolean = False
         Cursor.Show()
         RAWClause = ""
-        RawFullFileName = RawPath & "\" & IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat
+        RawFullFileName = GetRealFileName(Path.Combine(RawPath, IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat))
         ' The RAW file is recycled only when DeleteRawStatus is on and the file exists at prompt
         ' time. RAWClause doubles as the flag tested before the second Recycle call.
         If DeleteRawStatus And File.Exists(RawFullFileName) Then RAWClause = " (and the RAW version)"
@@ -2024,7 +2024,7 @@ Public Class FullscreenForm
                 ' MaxIndex is decremented rather than taken from the new listing, so the listing
                 ' must hold exactly one entry fewer than before.
                 MaxIndex -= 1
-                FilteredFiles = Directory.GetFiles(RootPath & "\", "*." & FilterMode)
+                FilteredFiles = GetFolderFiles(RootPath, "*." & FilterMode)
                 CurrentFile = FilteredFiles(FileIndex)
                 If Not DisableSelectionFeatures Then
                     ' Ok, Deletion Works & Resort Array

@@ -19,4 +19,15 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Opens a new Outlook mail with the current image attached, for the user to address and send.
+    ''' </summary>
+    Private Sub MailImage()
+        Dim OutlookApplication As Outlook._Application = New Outlook.ApplicationClass
+        Dim Mail As Outlook._MailItem = CType(OutlookApplication.CreateItem(Outlook.OlItemType.olMailItem), Outlook._MailItem)
+        Mail.Subject = System.IO.Path.GetFileName(CurrentFile)
+        Mail.Attachments.Add(CurrentFile)
+        Mail.Display()
+    End Sub
+
 End Class

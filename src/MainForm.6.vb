@@ -244,6 +244,86 @@ Partial Public Class MainForm
     End Sub
 #End Region
 
+#Region " Settings Kept In The Registry "
+
+    ''' <summary>
+    ''' In the order of the Interface Colour Scheme menu; scheme 1 is the designer's colour.
+    ''' </summary>
+    Private Shared ReadOnly SchemeColours() As Color = {Color.FromArgb(102, 153, 204), Color.LightGray, Color.Orange, Color.Violet, Color.LightSkyBlue, Color.IndianRed, Color.Plum, Color.Goldenrod, Color.FromArgb(119, 221, 119), Color.Chocolate}
+
+    Private Function SchemeMenuItems() As MenuItem()
+        Return New MenuItem() {MenuItem82, MenuItem58, MenuItem59, MenuItem54, MenuItem55, MenuItem60, MenuItem61, MenuItem62, MenuItem94, MenuItem115}
+    End Function
+
+    Private Sub SelectColourScheme(ByVal SchemeIndex As Integer)
+        ColourSchemeIndex = SchemeIndex
+        BackColor = SchemeColours(SchemeIndex - 1)
+        Dim SchemeItems() As MenuItem = SchemeMenuItems()
+        For i As Integer = 0 To SchemeItems.Length - 1
+            SchemeItems(i).Checked = (i = SchemeIndex - 1)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The choice is saved, so the next start comes up in it.
+    ''' </summary>
+    Private Sub SelectColourSchemeAndMsg(ByVal SchemeIndex As Integer)
+        SelectColourScheme(SchemeIndex)
+        CurrentRegistry.SetString(CurrentRegKey, RegNameEntry, "ColourScheme", CStr(SchemeIndex))
+        MessageLabel.Text = "Colour Scheme: " & SchemeMenuItems()(SchemeIndex - 1).Text
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(750)
+        MessageLabel.Visible = False
+        UnlockTask()
+    End Sub
+
+    Private Sub CycleScheme()
+        If ColourSchemeIndex = 10 Then
+            SelectColourSchemeAndMsg(1)
+        Else
+            SelectColourSchemeAndMsg(ColourSchemeIndex + 1)
+        End If
+    End Sub
+
+    Private Sub ReadAndSetColourScheme()
+        Dim StoredScheme As String = CurrentRegistry.GetString(CurrentRegKey, RegNameEntry, "ColourScheme")
+        If StoredScheme = "---Not Found---" Then StoredScheme = "1"
+        SelectColourScheme(CInt(StoredScheme))
+    End Sub
+
+    ''' <summary>
+    ''' In the order of the Camera RAW File Format menu. Two items share .raw and two share .x3f,
+    ''' so the item's position is what is saved.
+    ''' </summary>
+    Private Shared ReadOnly RAWFormatExtensions() As String = {".crw", ".cr2", ".bay", ".dng", ".x3f", ".raf", ".kdc", ".mrw", ".raw", ".nef", ".orf", ".raw", ".pef", ".x3f", ".srf"}
+
+    Private Sub SelectRAWFileFormat(ByVal FormatIndex As Integer)
+        Dim FormatItems() As MenuItem = {MenuItem65, MenuItem66, MenuItem67, MenuItem68, MenuItem69, MenuItem70, MenuItem71, MenuItem72, MenuItem73, MenuItem74, MenuItem75, MenuItem76, MenuItem77, MenuItem78, MenuItem79}
+        For i As Integer = 0 To FormatItems.Length - 1
+            FormatItems(i).Checked = (i = FormatIndex)
+        Next
+        RAWFileFormat = RAWFormatExtensions(FormatIndex)
+        RAWFileFormatDesc = FormatItems(FormatIndex).Text
+    End Sub
+
+    Private Sub ReadAndSetRAWFileFormat()
+        Dim StoredFormat As String = CurrentRegistry.GetString(CurrentRegKey, RegNameEntry, "RAWFileFormat")
+        If StoredFormat = "---Not Found---" Then StoredFormat = "1" ' Canon SLR (CR2)
+        SelectRAWFileFormat(CInt(StoredFormat))
+    End Sub
+
+    Private Sub SelectDateFormat(ByVal UKFormat As Boolean)
+        UKDateFormat = UKFormat
+        MenuItem127.Checked = UKFormat
+        MenuItem128.Checked = Not UKFormat
+    End Sub
+
+    Private Sub ReadAndSetDateFormat()
+        SelectDateFormat(CurrentRegistry.GetString(CurrentRegKey, RegNameEntry, "DateFormat") <> "US")
+    End Sub
+#End Region
+
     Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Dim senderControl As Control = DirectCast(sender, Control)
         ' Toggle size state.
@@ -327,7 +407,7 @@ Partial Public Class MainForm
             FormImageOpen()
             FilterModeTextbox.Text = "*." & FilterMode
             CurrentFolderTextbox.Text = RootPath
-            FilteredFiles = Directory.GetFiles(RootPath & "\", "*." & FilterMode)
+            FilteredFiles = GetFolderFiles(RootPath, "*." & FilterMode)
             FileScan = 0
             FileIndex = 0
             For Each FileCandidate As String In FilteredFiles
@@ -365,12 +445,12 @@ Partial Public Class MainForm
         RawPath = RootPath
         Try
             'Raw File Sub-Folder Check
-            Dim RawSubFiles() As String = Directory.GetFiles(RootPath & "\Raw\", "*" & RAWFileFormat)
+            Dim RawSubFiles() As String = GetFolderFiles(GetRealFileName(Path.Combine(RootPath, "Raw")), "*" & RAWFileFormat)
             If RawSubFiles.Length = 0 Then
                 RawSubFolderMode = False
             Else
                 RawSubFolderMode = True
-                RawPath = RootPath & "\Raw"
+                RawPath = GetRealFileName(Path.Combine(RootPath, "Raw"))
             End If
         Catch ex As Exception
             RawSubFolderMode = False
@@ -383,7 +463,7 @@ Partial Public Class MainForm
             RawSubfolderStatusLabel.Text = "No"
         End If
         'Total RAW File Count
-        RawFiles = Directory.GetFiles(RawPath & "\", "*" & RAWFileFormat)
+        RawFiles = GetFolderFiles(RawPath, "*" & RAWFileFormat)
         If RawFiles.Length >= 1 Then
             TotalRawFilesStatusLabel.ForeColor = Color.Green
         Else
@@ -391,6 +471,35 @@ Partial Public Class MainForm
         End If
         RedAmberGreenSyncStatus()
     End Sub
+
+    ''' <summary>
+    ''' Lists Folder's files whose extension matches Pattern ("*.JPG", "*.cr2") in any case, sorted
+    ''' by name, as Windows lists a folder. As on Windows, a three-letter extension also matches
+    ''' longer ones, so "*.TIF" finds .tiff files too.
+    ''' </summary>
+    Public Shared Function GetFolderFiles(ByVal Folder As String, ByVal Pattern As String) As String()
+        Dim Extension As String = Path.GetExtension(Pattern).ToUpper()
+        Dim Found As New List(Of String)
+        For Each Candidate As String In Directory.GetFiles(Folder)
+            If Path.GetExtension(Candidate).ToUpper().StartsWith(Extension) Then Found.Add(Candidate)
+        Next
+        Found.Sort(StringComparer.OrdinalIgnoreCase)
+        Return Found.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Gives the name an existing file or folder has on disk, matched in any case as Windows
+    ''' matches it; the name as given when there is none.
+    ''' </summary>
+    Public Shared Function GetRealFileName(ByVal FileName As String) As String
+        Dim Folder As String = Path.GetDirectoryName(FileName)
+        If Directory.Exists(Folder) Then
+            For Each Candidate As String In Directory.GetFileSystemEntries(Folder)
+                If String.Compare(Path.GetFileName(Candidate), Path.GetFileName(FileName), True) = 0 Then Return Candidate
+            Next
+        End If
+        Return FileName
+    End Function
 
     Private Sub RedAmberGreenSyncStatus()
         TotalRawFilesStatusLabel.Text = RawFiles.Length
@@ -402,7 +511,7 @@ Partial Public Class MainForm
             Match = True
             For Each RawFileItem As String In RawFiles
                 RawFileItemNameOnly = System.IO.Path.GetFileNameWithoutExtension(RawFileItem)
-                If System.IO.File.Exists(RootPath & "\" & RawFileItemNameOnly & "." & FilterMode) = False Then Match = False
+                If System.IO.File.Exists(GetRealFileName(Path.Combine(RootPath, RawFileItemNameOnly & "." & FilterMode))) = False Then Match = False
             Next
             If Match = True Then
                 If RawSubFolderMode = True Then
@@ -497,13 +606,53 @@ Partial Public Class MainForm
             FileNumberLabel.Text = "[File " & (FileIndex + 1) & " Out Of " & (MaxIndex + 1) & "]"
         End If
         If DisableSelectionFeatures = False AndAlso StatusArray(FileIndex) = True Then FileNumberLabel.Text &= "  √"
-        RawFullFileName = RawPath & "\" & System.IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat
+        RawFullFileName = GetRealFileName(Path.Combine(RawPath, System.IO.Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat))
         If System.IO.File.Exists(RawFullFileName) Then
             RawVersionStatusLabel.ForeColor = Color.Green
             RawVersionStatusLabel.Text = "Yes"
         Else
             RawVersionStatusLabel.ForeColor = Color.Red
             RawVersionStatusLabel.Text = "No"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The window's twin of FullscreenForm.DeleteImages.
+    ''' </summary>
+    Private Sub DeleteImages()
+        Dim DeletedFileFlag As Boolean = False
+        RAWClause = ""
+        RawFullFileName = GetRealFileName(Path.Combine(RawPath, Path.GetFileNameWithoutExtension(CurrentFile) & RAWFileFormat))
+        If DeleteRawStatus And File.Exists(RawFullFileName) Then RAWClause = " (and the RAW version)"
+        Conf = MessageBox.Show("Are you sure you want to send '" & _
+        Path.GetFileName(CurrentFile) & "'" & RAWClause & _
+        " to the Recycle Bin?", "Confirm File Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+        If Conf = vbYes Then
+            Cursor.Current = Cursors.WaitCursor
+            ' Releases the lock Image.FromFile holds on the file.
+            ImagePictureBox.Image.Dispose()
+            Recycle(CurrentFile)
+            If Not RAWClause = "" Then Recycle(RawFullFileName)
+            If FileIndex = MaxIndex Then
+                FileIndex -= 1
+                DeletedFileFlag = True
+            End If
+            If MaxIndex = 0 Then
+                FormImageClose()
+            Else
+                MaxIndex -= 1
+                FilteredFiles = GetFolderFiles(RootPath, "*." & FilterMode)
+                CurrentFile = FilteredFiles(FileIndex)
+                ' The marks after the deleted file move down one place to stay with their files.
+                If Not DisableSelectionFeatures And Not DeletedFileFlag Then
+                    For i As Integer = FileIndex To MaxIndex
+                        StatusArray(i) = StatusArray(i + 1)
+                    Next
+                End If
+                UpdateFolderModeStatus()
+                RenderCurrentImage()
+            End If
+            Cursor.Current = Cursors.Default
         End If
     End Sub
 End Class

@@ -409,6 +409,16 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' Ends the program at once, wherever it is called from. The tray icon is taken down first so
+    ''' that it does not linger in the tray.
+    ''' </summary>
+    Private Sub ExitProgram()
+        NotifyIcon1.Visible = False
+        NotifyIcon1.Dispose()
+        End
+    End Sub
+
+    ''' <summary>
     ''' FilteredFiles must hold at least one entry, and MaxIndex must be its last index. FileIndex
     ''' stays within 0 to MaxIndex.
     ''' </summary>
@@ -674,6 +684,170 @@ Partial Public Class MainForm
         End If
     End Sub
 
+    Private Sub ToggleFullscreenInfoBars()
+        ViewStatus = Not ViewStatus
+        MenuItem17.Checked = ViewStatus
+        If ViewStatus = True Then
+            MessageLabel.Text = "Fullscreen Info Bars: On"
+        Else
+            MessageLabel.Text = "Fullscreen Info Bars: Off"
+        End If
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(750)
+        MessageLabel.Visible = False
+        UnlockTask()
+    End Sub
+
+    ''' <summary>
+    ''' Index 0 to 3 is Tiny, Small, Medium and Large, as in FullscreenForm.SetInfoBarsFontSize.
+    ''' </summary>
+    Private Sub SelectInfoBarsFontSize(ByVal SizeIndex As Integer)
+        InfoBarsSizeIndex = SizeIndex
+        MenuItem18.Checked = (SizeIndex = 0)
+        MenuItem23.Checked = (SizeIndex = 1)
+        MenuItem24.Checked = (SizeIndex = 2)
+        MenuItem96.Checked = (SizeIndex = 3)
+    End Sub
+
+    Private Sub SelectLargeInfoBar()
+        SelectInfoBarsFontSize(3)
+    End Sub
+
+    Private Sub SelectSmallInfoBar()
+        SelectInfoBarsFontSize(1)
+    End Sub
+
+    Private Sub SelectInfoBarsFontSizeAndMsg(ByVal SizeIndex As Integer)
+        SelectInfoBarsFontSize(SizeIndex)
+        Select Case SizeIndex
+            Case 0 : MessageLabel.Text = "Info Bars Font Size: Tiny"
+            Case 1 : MessageLabel.Text = "Info Bars Font Size: Small"
+            Case 2 : MessageLabel.Text = "Info Bars Font Size: Medium"
+            Case 3 : MessageLabel.Text = "Info Bars Font Size: Large"
+        End Select
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(900)
+        MessageLabel.Visible = False
+        UnlockTask()
+    End Sub
+
+    ''' <summary>
+    ''' Counts down with a wrap, as in fullscreen: Large, Medium, Small, Tiny, then Large again.
+    ''' </summary>
+    Private Sub CycleInfoBarsFontSize()
+        If InfoBarsSizeIndex = 0 Then
+            SelectInfoBarsFontSizeAndMsg(3)
+        Else
+            SelectInfoBarsFontSizeAndMsg(InfoBarsSizeIndex - 1)
+        End If
+    End Sub
+
+    Private Sub ToggleAspectRatio()
+        LockedAspectRatio = Not LockedAspectRatio
+        MenuItem99.Checked = LockedAspectRatio
+        MenuItem100.Checked = Not LockedAspectRatio
+        If LockedAspectRatio = True Then
+            MessageLabel.Text = "Aspect Ratio: Locked"
+        Else
+            MessageLabel.Text = "Aspect Ratio: Manual (Force To Fit)"
+        End If
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(1100)
+        MessageLabel.Visible = False
+        UnlockTask()
+        If ImageOpen = True Then RenderCurrentImage()
+    End Sub
+
+    Private Sub ToggleAutoExpandSmall()
+        AutoExpandSmall = Not AutoExpandSmall
+        MenuItem97.Checked = AutoExpandSmall
+        If AutoExpandSmall = True Then
+            MessageLabel.Text = "Expand Small Images: On"
+        Else
+            MessageLabel.Text = "Expand Small Images: Off"
+        End If
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(900)
+        MessageLabel.Visible = False
+        UnlockTask()
+        If ImageOpen = True Then RenderCurrentImage()
+    End Sub
+
+    Private Sub EnableTransparencyMode()
+        Transparency = True
+        MenuItem102.Checked = True
+        ' FormOpacity is in tenths, so 7 gives 0.7.
+        Opacity = FormOpacity / 10
+    End Sub
+
+    Private Sub DisableTransparencyMode()
+        Transparency = False
+        MenuItem102.Checked = False
+        Opacity = 1.0
+    End Sub
+
+    ''' <summary>
+    ''' The message is shown at full opacity, and the new mode is applied once it has gone.
+    ''' </summary>
+    Private Sub ToggleTransparencyModeAndMsg()
+        TransparencyModeUsed = True
+        If Transparency = True Then
+            MessageLabel.Text = "Transparency Mode: Off"
+        Else
+            MessageLabel.Text = "Transparency Mode: On"
+        End If
+        MessageLabel.Visible = True
+        LockTask()
+        Sleep(650)
+        MessageLabel.Visible = False
+        If Transparency = True Then
+            DisableTransparencyMode()
+        Else
+            EnableTransparencyMode()
+        End If
+        UnlockTask()
+    End Sub
+
+    ''' <summary>
+    ''' Level 0 to 10 is 0% to 100%, one tick a level; it applies at once while Transparency is on.
+    ''' </summary>
+    Private Sub SetTransparencyLevel(ByVal Level As Integer)
+        FormOpacity = Level
+        Dim LevelItems() As MenuItem = {MenuItem50, MenuItem105, MenuItem106, MenuItem107, MenuItem108, MenuItem109, MenuItem110, MenuItem111, MenuItem112, MenuItem113, MenuItem114}
+        For i As Integer = 0 To LevelItems.Length - 1
+            LevelItems(i).Checked = (i = Level)
+        Next
+        If Transparency = True Then Opacity = FormOpacity / 10
+    End Sub
+
+    ''' <summary>
+    ''' While transparency is on, the changed opacity is itself the feedback, as in fullscreen.
+    ''' </summary>
+    Private Sub TransparencyLevelMsg()
+        If Transparency = False Then
+            MessageLabel.Text = "Transparency Level: " & FormOpacity * 10 & "%"
+            MessageLabel.Visible = True
+            LockTask()
+            Sleep(550)
+            MessageLabel.Visible = False
+            UnlockTask()
+        End If
+    End Sub
+
+    Private Sub DecreaseTransparencyLevel()
+        SetTransparencyLevel(Math.Max(FormOpacity - 1, 0))
+        TransparencyLevelMsg()
+    End Sub
+
+    Private Sub IncreaseTransparencyLevel()
+        SetTransparencyLevel(Math.Min(FormOpacity + 1, 10))
+        TransparencyLevelMsg()
+    End Sub
+
     Private Sub SlideShowMode()
         Dim index As Integer
         Dim cont As Boolean
@@ -742,6 +916,57 @@ Partial Public Class MainForm
             UnlockTask() ' Enable Buttons/Menu Items
         Else
             ExitProgram()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fullscreen works on the shared CurrentFile, FileIndex and FilteredFiles, so the window goes
+    ''' on with the file fullscreen ended on. What fullscreen asked for on leaving comes back
+    ''' through the shared flags, each cleared once it is done.
+    ''' </summary>
+    Private Sub FullScreenMode()
+        If Transparency Then
+            Opacity = 0 ' Keeps the window out of sight behind a see-through fullscreen
+        End If
+        Me.Update()
+        Dim FullscreenDisplay As New FullscreenForm
+        FullscreenDisplay.ShowDialog()
+        If ExitProgramFlag Then
+            Call ExitProgram()
+        End If
+        If Transparency Then
+            Opacity = FormOpacity / 10
+        Else
+            Opacity = 1.0
+        End If
+        If OpenNewFolderFS Then
+            OpenNewFolderFS = False
+            Call ProcessInitialFile()
+        ElseIf CloseFSPicture Then
+            CloseFSPicture = False
+            Call FormImageClose()
+        Else
+            Call UpdateFolderModeStatus()
+            Call RenderCurrentImage()
+        End If
+        If HideFS Then
+            HideFS = False
+            Hide()
+        End If
+        ' Mail and wallpaper were asked for from fullscreen, so fullscreen comes back after them.
+        If MailFS Then
+            MailFS = False
+            ReEnterFullscreen = True
+            Call MailImage()
+        End If
+        If WallpaperFS Then
+            WallpaperFS = False
+            ReEnterFullscreen = True
+            Call ChangeWallpaper()
+        End If
+        If ReEnterFullscreen Then
+            ReEnterFullscreen = False
+            Call FullScreenMode()
         End If
     End Sub
 End Class

@@ -416,11 +416,11 @@ Partial Public Class MainForm
                 Conf = CInt(ProcessDialog.ShowDialog())
                 If Conf = 1 Then
                     LockTask()
-                    ' Substring from LastIndexOf keeps the backslash. RootPath "C:\Photos\Trip"
+                    ' Substring from LastIndexOf keeps the separator. RootPath "C:\Photos\Trip"
                     ' with mode "Copy" appends "\Trip [Copy]" after MyPicturesFolder & CopyFolder.
-                    ' RootPath must contain a backslash, because an index of -1 makes Substring
+                    ' RootPath must contain a separator, because an index of -1 makes Substring
                     ' throw.
-                    DestinationFolder = MyPicturesFolder & CopyFolder & RootPath.Substring(RootPath.LastIndexOf("\")) & " [" & ProcessingMode & "]"
+                    DestinationFolder = MyPicturesFolder & CopyFolder & RootPath.Substring(RootPath.LastIndexOf(Path.DirectorySeparatorChar)) & " [" & ProcessingMode & "]"
                     MessageLabel.Text = "Processing. . . (Press ""Q"" To Quit)"
                     MessageLabel.Visible = True
                     Cursor.Current = Cursors.WaitCursor
@@ -433,10 +433,10 @@ Partial Public Class MainForm
                         Catch ex As Exception
                         End Try
                     End If
-                    ' The trailing backslash is added after the folder is created so file names
+                    ' The trailing separator is added after the folder is created so file names
                     ' can be appended directly. It is trimmed off again before the folder is
                     ' reopened.
-                    DestinationFolder &= "\"
+                    DestinationFolder &= Path.DirectorySeparatorChar
                     For i = 0 To MaxIndex
                         If StatusArray(i) Then
                             ProcessedCount += 1
@@ -580,11 +580,11 @@ Partial Public Class MainForm
                         ' matching file in the destination folder.
                         If Conf = 1 Then
                             FormImageClose()
-                            RootPath = DestinationFolder.TrimEnd("\"c)
+                            RootPath = DestinationFolder.TrimEnd(Path.DirectorySeparatorChar)
                             ' A three-character extension pattern also matches longer extensions,
                             ' so "*.tif" picks up ".tiff" as well. FilteredFiles(0) needs at least
                             ' one match. In Copy mode the pattern still uses ProcessingFiletype.
-                            FilteredFiles = Directory.GetFiles(RootPath & "\", "*" & ProcessingFiletype)
+                            FilteredFiles = GetFolderFiles(RootPath, "*" & ProcessingFiletype)
                             CurrentFile = FilteredFiles(0)
                             ' The current directory must follow RootPath, because the size total
                             ' at the start of processing resolves bare file names against it.

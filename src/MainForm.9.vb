@@ -635,6 +635,12 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
+    Public Shared Sub ShowVersionInfo()
+        Dim AboutBox As New AboutBoxForm
+        AboutBox.BackColor = My.Forms.MainForm.BackColor
+        AboutBox.ShowDialog()
+    End Sub
+
     Private Sub MenuItem80_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem80.Click
         LockTask()
         TestLCD()
@@ -742,9 +748,34 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
     Private Sub ShowHelpFile()
         ' A missing help file is ignored without any message. Process.Start opens the .chm through
         ' its shell association.
-        If File.Exists(AssemblyPath & "\Help File.chm") Then
-            System.Diagnostics.Process.Start(AssemblyPath & "\Help File.chm")
+        If File.Exists(Path.Combine(AssemblyPath, "Help File.chm")) Then
+            System.Diagnostics.Process.Start(Path.Combine(AssemblyPath, "Help File.chm"))
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Shared, as fullscreen and the zoom view show it too. The lists follow the KeyDown handlers
+    ''' of the window, of FullscreenForm and of FullsizeZoomForm.
+    ''' </summary>
+    Public Shared Sub ShowKeyControls()
+        MsgBox("Window:" & vbCrLf & _
+            "O Open Image,  C Close Image (Exit With None Open),  Escape Exit" & vbCrLf & _
+            "Home / End / Page Up / Page Down  First / Last / Previous / Next Image" & vbCrLf & _
+            "F Fullscreen,  S Slideshow (Q Quits),  Z Fullsize Zoom [1:1],  H Minimise" & vbCrLf & _
+            "Delete  Delete Image,  E Explore Folder,  M Email Image,  W Set As Wallpaper" & vbCrLf & _
+            "7 8 9 0 Slideshow Speed,  R Repeat,  2 Wallpaper Style,  I / 5 Fullscreen Info Bars / Font Size" & vbCrLf & _
+            "G Greyscale,  A Aspect Ratio,  L Expand Small Images,  . Colour Scheme" & vbCrLf & _
+            "T Transparency,  4 / 6 Transparency Level Down / Up" & vbCrLf & _
+            ", Camera Model,  / Shot Taken,  X Exif Info,  P Folder Report" & vbCrLf & _
+            "+ / - Select / Deselect File,  [ or Ctrl+A / ] Select / Deselect All,  Insert or ~ Process Selected" & vbCrLf & _
+            "D LCD Dead Pixel Test,  Y Calendar,  K Keyboard Controls,  V About,  F1 Help" & vbCrLf & vbCrLf & _
+            "Fullscreen:" & vbCrLf & _
+            "F or Enter Back To The Window,  C Close Image,  H Hide,  Escape Exit" & vbCrLf & _
+            "I Info Bars,  Space Select / Deselect File,  M Email Image,  W Set As Wallpaper" & vbCrLf & _
+            "Home, End, Page Up, Page Down, Delete, S, R, 7 8 9 0, 2, 5, G, A, L, T, 4, 6, comma, /, X, P, Z," & vbCrLf & _
+            "Y, D, K, V, + -, [ ], Ctrl+A, Insert and ~ As In The Window" & vbCrLf & vbCrLf & _
+            "Fullsize Zoom [1:1]:" & vbCrLf & _
+            "Z Back,  X Exif Info,  T Folder Report,  K Keyboard Controls,  Escape Exit", MsgBoxStyle.OkOnly, "Keyboard Controls")
     End Sub
 
 End Class

@@ -45,20 +45,6 @@ Partial Public Class MainForm
     Private Const MasterDefault As String = "47249521"
     Public Shared StoredStatus As Boolean 'Used to store the status of the main form prior to a Wait state
     Public Shared StoredStatusForSleep As Boolean 'Used to store the status of the main form prior to a Sleep state
-    Const ONE_MB As Double = 1048576  '2 ^ 20
-    Const ONE_GB As Double = 1073741824  '2 ^ 30
-    Const ONE_TB As Double = 1099511627776 '2 ^ 40
-    Const ONE_PB As Double = 1125899906842624 '2 ^ 50
-    ''' <summary>
-    ''' As a Double this literal rounds to exactly 2 ^ 60, because neighbouring Doubles at this
-    ''' size are 256 apart.
-    ''' </summary>
-    Const ONE_EB As Double = 1152921504606847000 '2 ^ 60
-    ''' <summary>
-    ''' Values from here up go beyond Long range and can only be held as floating point.
-    ''' </summary>
-    Const ONE_ZB As Double = 1.1805916207174113E+21 '2 ^ 70
-    Const ONE_YB As Double = 1.2089258196146292E+24 '2 ^ 80
 
     'Declaration to create NonContinuous Arrays
     Public Shared StatusArray As BitArray = New BitArray(4000, False)
@@ -133,7 +119,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Shared Unlocked As Boolean = True
     Public Shared ExitProgramFlag As Boolean = False
-    Public Shared CopyFolder As String = "\Picture Viewer Pro"
+    Public Shared CopyFolder As String = Path.DirectorySeparatorChar & "Picture Viewer Pro"
     Public Shared GreyScaleMode As Boolean = False
     Public Shared ImageMode As String = ""
     Public Shared ImagePercent As String = ""
@@ -153,7 +139,7 @@ Partial Public Class MainForm
     ''' The current-user hive, so settings stored under RegNameEntry are per user and can be
     ''' written without administrator rights.
     ''' </summary>
-    Public Shared CurrentRegKey As RegistryKey = Registry.CurrentUser
+    Public Shared CurrentRegKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser
 
 #Region " Windows Form Designer generated code "
 
@@ -331,14 +317,6 @@ Partial Public Class MainForm
 #End Region
 
     ''' <summary>
-    ''' The value passed is used as a Win32 virtual-key code. Pass plain key codes such as
-    ''' Keys.ShiftKey, not modifier flags like Keys.Shift, which sit above the key-code bits.
-    ''' The high-order bit of the result is set when the key is down at the moment of the call,
-    ''' so a held key gives a negative Integer.
-    ''' </summary>
-    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal key As Keys) As Integer
-
-    ''' <summary>
     ''' Blocks the calling thread for the full interval and only then pumps the message queue
     ''' once. Painting, input and any OS shutdown request are handled in that single DoEvents
     ''' pass, not while the thread is asleep.
@@ -358,13 +336,5 @@ Partial Public Class MainForm
         ' DoEvents, so such a change does not survive the call.
         Unlocked = StoredStatusForSleep
     End Sub
-
-    ''' <summary>
-    ''' The ANSI entry point is bound, so the strings in SHFILEOPSTRUCT must be marshalled as
-    ''' ANSI. The file list passed in must end with two null characters, as the shell requires.
-    ''' A return of zero means the shell reported success.
-    ''' </summary>
-    Private Declare Function SHFileOperation Lib "shell32.dll" Alias _
-    "SHFileOperationA" (ByRef lpFileOp As SHFILEOPSTRUCT) As Int32
 
 End Class

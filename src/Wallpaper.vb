@@ -48,17 +48,17 @@ Public Class Wallpaper
                     _RegKey.Close()
 
                     ' True when the folder being viewed is the copy folder itself; CopyFolder ends
-                    ' in a backslash, so RootPath gets one added to match.
-                    If MainForm.RootPath & "\" = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder Then
+                    ' in a separator, so RootPath gets one added to match.
+                    If MainForm.RootPath & IO.Path.DirectorySeparatorChar = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder Then
 
                         ' A colour BMP in this folder is reused as is; copying a file onto itself
                         ' throws, so Current Wallpaper itself is not copied.
                         If MainForm.CurrentFile.ToUpper.EndsWith(".BMP") And Greyscale = False Then
                             If System.IO.Path.GetFileNameWithoutExtension(MainForm.CurrentFile) = "Current Wallpaper" Then
                             Else
-                                System.IO.File.Copy(MainForm.CurrentFile, MainForm.RootPath & "\Current Wallpaper.bmp", True)
+                                System.IO.File.Copy(MainForm.CurrentFile, IO.Path.Combine(MainForm.RootPath, "Current Wallpaper.bmp"), True)
                             End If
-                            _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "\Current Wallpaper.Bmp"
+                            _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "Current Wallpaper.Bmp"
                         Else
                             If Greyscale Then
                                 ' The source is disposed after drawing, which releases the file
@@ -98,7 +98,7 @@ Public Class Wallpaper
                             _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & System.IO.Path.GetFileNameWithoutExtension(MainForm.CurrentFile) & ".Bmp"
                             _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
 
-                            _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "\Current Wallpaper.Bmp"
+                            _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "Current Wallpaper.Bmp"
                             _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
 
                         End If
@@ -130,7 +130,7 @@ Public Class Wallpaper
                         _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & System.IO.Path.GetFileNameWithoutExtension(MainForm.CurrentFile) & ".Bmp"
                         _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
 
-                        _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "\Current Wallpaper.Bmp"
+                        _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "Current Wallpaper.Bmp"
                         _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
                     End If
 
@@ -157,9 +157,9 @@ Public Class Wallpaper
 
     End Function
     ''' <summary>
-    ''' Both backslashes are needed, because this is appended straight to the pictures folder path
+    ''' Both separators are needed, because this is appended straight to the pictures folder path
     ''' and file names are appended straight to it.
     ''' </summary>
-    Public Shared CopyFolder As String = "\Picture Viewer Pro\Wallpaper\"
+    Public Shared CopyFolder As String = IO.Path.DirectorySeparatorChar & IO.Path.Combine("Picture Viewer Pro", "Wallpaper") & IO.Path.DirectorySeparatorChar
 
 End Class
