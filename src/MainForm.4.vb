@@ -23,11 +23,15 @@ Partial Public Class MainForm
     ''' Opens a new Outlook mail with the current image attached, for the user to address and send.
     ''' </summary>
     Private Sub MailImage()
-        Dim OutlookApplication As Outlook._Application = New Outlook.ApplicationClass
-        Dim Mail As Outlook._MailItem = CType(OutlookApplication.CreateItem(Outlook.OlItemType.olMailItem), Outlook._MailItem)
+        Dim Mail As Outlook._MailItem = NewMail()
         Mail.Subject = System.IO.Path.GetFileName(CurrentFile)
         Mail.Attachments.Add(CurrentFile)
         Mail.Display()
     End Sub
+
+    Private Function NewMail() As Outlook._MailItem
+        Dim OutlookApplication As Outlook._Application = New Outlook.ApplicationClass
+        Return CType(OutlookApplication.CreateItem(Outlook.OlItemType.olMailItem), Outlook._MailItem)
+    End Function
 
 End Class

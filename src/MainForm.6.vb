@@ -298,8 +298,12 @@ Partial Public Class MainForm
     ''' </summary>
     Private Shared ReadOnly RAWFormatExtensions() As String = {".crw", ".cr2", ".bay", ".dng", ".x3f", ".raf", ".kdc", ".mrw", ".raw", ".nef", ".orf", ".raw", ".pef", ".x3f", ".srf"}
 
+    Private Function RAWFormatMenuItems() As MenuItem()
+        Return New MenuItem() {MenuItem65, MenuItem66, MenuItem67, MenuItem68, MenuItem69, MenuItem70, MenuItem71, MenuItem72, MenuItem73, MenuItem74, MenuItem75, MenuItem76, MenuItem77, MenuItem78, MenuItem79}
+    End Function
+
     Private Sub SelectRAWFileFormat(ByVal FormatIndex As Integer)
-        Dim FormatItems() As MenuItem = {MenuItem65, MenuItem66, MenuItem67, MenuItem68, MenuItem69, MenuItem70, MenuItem71, MenuItem72, MenuItem73, MenuItem74, MenuItem75, MenuItem76, MenuItem77, MenuItem78, MenuItem79}
+        Dim FormatItems() As MenuItem = RAWFormatMenuItems()
         For i As Integer = 0 To FormatItems.Length - 1
             FormatItems(i).Checked = (i = FormatIndex)
         Next
@@ -311,6 +315,20 @@ Partial Public Class MainForm
         Dim StoredFormat As String = CurrentRegistry.GetString(CurrentRegKey, RegNameEntry, "RAWFileFormat")
         If StoredFormat = "---Not Found---" Then StoredFormat = "1" ' Canon SLR (CR2)
         SelectRAWFileFormat(CInt(StoredFormat))
+    End Sub
+
+    ''' <summary>
+    ''' A format chosen from the menu is saved, and an open folder's RAW status is worked out again.
+    ''' </summary>
+    Private Sub ChangeRAWFileFormat(ByVal FormatIndex As Integer)
+        SelectRAWFileFormat(FormatIndex)
+        CurrentRegistry.SetString(CurrentRegKey, RegNameEntry, "RAWFileFormat", CStr(FormatIndex))
+        If ImageOpen Then
+            UpdateFolderModeStatus()
+            RenderCurrentImage()
+        Else
+            Me.Text = "Picture Viewer Pro [" & RegName & "] - RAW File Format: " & RAWFileFormatDesc
+        End If
     End Sub
 
     Private Sub SelectDateFormat(ByVal UKFormat As Boolean)
@@ -525,6 +543,26 @@ Partial Public Class MainForm
         Else
             SyncStatusLabel.BackColor = Color.Red
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Makes the RAW files match the images kept: every RAW file whose image (same name, the
+    ''' filter's extension, in any case) is no longer in RootPath goes to the Recycle Bin.
+    ''' </summary>
+    Private Sub RAWSync()
+        Dim OrphanedFiles As New List(Of String)
+        For Each RawFileItem As String In RawFiles
+            If Not File.Exists(GetRealFileName(Path.Combine(RootPath, Path.GetFileNameWithoutExtension(RawFileItem) & "." & FilterMode))) Then OrphanedFiles.Add(RawFileItem)
+        Next
+        If OrphanedFiles.Count = 0 Then
+            MsgBox("This folder is in sync: every RAW file has its image.", MsgBoxStyle.OkOnly, "RAWSync!")
+        ElseIf MsgBox(OrphanedFiles.Count & " RAW file(s) no longer have an image in this folder." & vbCrLf & _
+                "Send them to the Recycle Bin?", MsgBoxStyle.YesNo, "RAWSync!") = MsgBoxResult.Yes Then
+            For Each OrphanedFile As String In OrphanedFiles
+                Recycle(OrphanedFile)
+            Next
+        End If
+        UpdateFolderModeStatus()
     End Sub
 
     Private Sub RenderCurrentImage()

@@ -815,9 +815,13 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Level 0 to 10 is 0% to 100%, one tick a level; it applies at once while Transparency is on.
     ''' </summary>
+    Private Function TransparencyLevelMenuItems() As MenuItem()
+        Return New MenuItem() {MenuItem50, MenuItem105, MenuItem106, MenuItem107, MenuItem108, MenuItem109, MenuItem110, MenuItem111, MenuItem112, MenuItem113, MenuItem114}
+    End Function
+
     Private Sub SetTransparencyLevel(ByVal Level As Integer)
         FormOpacity = Level
-        Dim LevelItems() As MenuItem = {MenuItem50, MenuItem105, MenuItem106, MenuItem107, MenuItem108, MenuItem109, MenuItem110, MenuItem111, MenuItem112, MenuItem113, MenuItem114}
+        Dim LevelItems() As MenuItem = TransparencyLevelMenuItems()
         For i As Integer = 0 To LevelItems.Length - 1
             LevelItems(i).Checked = (i = Level)
         Next

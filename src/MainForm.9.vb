@@ -619,7 +619,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
         End If
     End Sub
 
-    Private Sub MenuItem83_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem83.Click
+    Private Sub MenuItem83_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem83.Click, MenuItem117.Click
         LockTask()
         ShowCalendar()
         UnlockTask()
@@ -641,7 +641,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
         AboutBox.ShowDialog()
     End Sub
 
-    Private Sub MenuItem80_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem80.Click
+    Private Sub MenuItem80_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem80.Click, MenuItem119.Click
         LockTask()
         TestLCD()
         UnlockTask()
@@ -746,10 +746,10 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
     End Sub
 
     Private Sub ShowHelpFile()
-        ' A missing help file is ignored without any message. Process.Start opens the .chm through
-        ' its shell association.
+        ' A missing help file is ignored without any message. The Windows help viewer, hh.exe,
+        ' opens the .chm.
         If File.Exists(Path.Combine(AssemblyPath, "Help File.chm")) Then
-            System.Diagnostics.Process.Start(Path.Combine(AssemblyPath, "Help File.chm"))
+            System.Diagnostics.Process.Start("hh.exe", """" & Path.Combine(AssemblyPath, "Help File.chm") & """")
         End If
     End Sub
 
