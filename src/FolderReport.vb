@@ -44,18 +44,18 @@ Public Class FolderReport
 
         ReportLabel.Text = ReportText
 
-        TotalFiles = IO.Directory.GetFiles(MainForm.RootPath & "\", "*.JPG")
+        TotalFiles = MainForm.GetFolderFiles(MainForm.RootPath, "*.JPG")
         JPGLabel.Text = TotalFiles.Length & " File(s)"
 
-        TotalFiles = IO.Directory.GetFiles(MainForm.RootPath & "\", "*.BMP")
+        TotalFiles = MainForm.GetFolderFiles(MainForm.RootPath, "*.BMP")
         BMPLabel.Text = TotalFiles.Length & " File(s)"
 
-        TotalFiles = IO.Directory.GetFiles(MainForm.RootPath & "\", "*.PNG")
+        TotalFiles = MainForm.GetFolderFiles(MainForm.RootPath, "*.PNG")
         PNGLabel.Text = TotalFiles.Length & " File(s)"
 
         ' A three-letter extension pattern also matches longer extensions, so .tiff files are
         ' counted too.
-        TotalFiles = IO.Directory.GetFiles(MainForm.RootPath & "\", "*.TIF")
+        TotalFiles = MainForm.GetFolderFiles(MainForm.RootPath, "*.TIF")
         TIFLabel.Text = TotalFiles.Length & " File(s)"
 
         Me.Update()
