@@ -38,6 +38,17 @@ Public Class ViewingTests
     End Sub
 
     <Fact>
+    Public Sub TheSyncLightIsAmberWhenTheRawFilesMatchBesideTheImages()
+        Ui.Run(Sub()
+                   Dim Folder As String = MakeFolder("amber", "a.jpg", "b.JPG", "A.CR2", "b.cr2")
+                   Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
+                   Assert.Equal("No", Window.RawSubfolderStatusLabel.Text)
+                   Assert.Equal("Yes", Window.RawVersionStatusLabel.Text)
+                   Assert.Equal(Color.DarkOrange, Window.SyncStatusLabel.BackColor)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CloseTheImageThenExit()
         Ui.Run(Sub()
                    Dim Folder As String = MakeFolder("close", "a.jpg")
