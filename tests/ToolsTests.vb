@@ -65,6 +65,23 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub DeleteInFullscreenSendsTheImageToTheTrash()
+        Ui.Run(Sub()
+                   Dim Folder As String = MakeFolder("delete fullscreen", "a.jpg", "b.jpg")
+                   Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
+                   WhenMessagesShown("Yes")
+                   WhenShown(Of FullscreenForm)(Sub(Fullscreen)
+                                                    Press(Fullscreen, Keys.Delete)
+                                                    Press(Fullscreen, Keys.F)
+                                                End Sub)
+                   Press(Window, Keys.F)
+                   Assert.True(InTrash(Path.Combine(Folder, "a.jpg")))
+                   Assert.Equal("b.jpg", Window.CurrentImageTextbox.Text)
+                   Assert.Equal("[File 1 Out Of 1]  100%", Window.FileNumberLabel.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ProcessingCopiesTheSelectedFilesAndOpensThem()
         Ui.Run(Sub()
                    MainForm.RegisteredVersion = True
