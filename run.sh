@@ -11,7 +11,10 @@ mkdir -p "$HOME/.mono/registry/CurrentUser/control panel/desktop"
 # explorer.exe and hh.exe stand in for Windows Explorer and the help viewer.
 PATH="$here/stubs:$PATH"
 export PATH
+# Without RENDER, cairo (under Mono's libgdiplus) draws a 24-bit image shown at its own size.
+CAIRO_DEBUG=xrender-version=0.0
+export CAIRO_DEBUG
 if [ -n "$DISPLAY" ]; then
     exec mono "$exe" "$@"
 fi
-exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe" "$@"
+exec xvfb-run -a -s "-screen 0 1920x1200x24" mono "$exe" "$@"
