@@ -120,7 +120,7 @@ Public Class FullscreenForm
     Private Sub RenderCurrentImageWithUpdate()
         ' Disposing the previous image first frees its memory and, in colour mode, releases the
         ' lock Image.FromFile holds on the previous file.
-        If Not ImagePictureBox.Image Is Nothing Then ImagePictureBox.Image.Dispose()
+        If Not ImagePictureBox.Image Is Nothing Then ImagePictureBox.Image.Dispose() : ImagePictureBox.Image = Nothing
         If GreyScaleMode Then
             ' Create Via Greyscale [ColorMatrix]
             Dim img As Image = Image.FromFile(CurrentFile)
@@ -131,7 +131,7 @@ Public Class FullscreenForm
             ' and the other info routines read EXIF from ImagePictureBox.Image. Without this,
             ' greyscale mode would show no camera details.
             For Each p As PropertyItem In img.PropertyItems
-                bmp.SetPropertyItem(p)
+                Try : bmp.SetPropertyItem(p) : Catch ex As NotSupportedException : End Try
             Next
 
             Dim attributes As New ImageAttributes()
@@ -498,6 +498,7 @@ Public Class FullscreenForm
 
                 ' 1 is DialogResult.OK; any other result leaves the files untouched.
                 Conf = ProcessingDialogue.ShowDialog()
+                ProcessingDialogue.Dispose()
                 If Conf = 1 Then
 
                     Cursor.Hide()
@@ -561,7 +562,7 @@ Public Class FullscreenForm
                                     Dim bmp As Bitmap = New Bitmap(img.Width, img.Height)
                                     Dim g As Graphics = Graphics.FromImage(bmp)
                                     For Each p As PropertyItem In img.PropertyItems
-                                        bmp.SetPropertyItem(p)
+                                        Try : bmp.SetPropertyItem(p) : Catch ex As NotSupportedException : End Try
                                     Next
                                     Dim attributes As New ImageAttributes()
                                     attributes.SetColorMatrix(cm)
@@ -612,7 +613,7 @@ Public Class FullscreenForm
                                     ' Copied as in the greyscale branch, so the converted file
                                     ' keeps the source's EXIF data.
                                     For Each p As PropertyItem In img.PropertyItems
-                                        bmp.SetPropertyItem(p)
+                                        Try : bmp.SetPropertyItem(p) : Catch ex As NotSupportedException : End Try
                                     Next
                                     g.DrawImage(img, New Rectangle(0, 0, img.Width, img.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel)
                                     g.Dispose()
@@ -673,6 +674,7 @@ Public Class FullscreenForm
                         Dim ProcessingReportDialogue As New ProcessingReportDialog
                         ProcessingReportDialogue.BackColor = MainForm.BackColor
                         Conf = ProcessingReportDialogue.ShowDialog()
+                        ProcessingReportDialogue.Dispose()
                         Cursor.Hide()
                         Update()
 
@@ -1318,6 +1320,7 @@ Public Class FullscreenForm
             Cursor.Show()
             Dim FullsizeZoomDisplay As New FullsizeZoomForm
             FullsizeZoomDisplay.ShowDialog()
+            FullsizeZoomDisplay.Dispose()
             ' Checked after the zoom form returns; when set, this form closes as well.
             If ExitProgramFlag Then
                 Close()
@@ -1724,11 +1727,13 @@ Public Class FullscreenForm
             TestLCDMsg.BackColor = MainForm.BackColor
             TestLCDMsg.DescriptionLabel.BackColor = MainForm.BackColor
             Conf = TestLCDMsg.ShowDialog()
+            TestLCDMsg.Dispose()
             ' 1 is DialogResult.OK; only then does the pixel test run.
             If Conf = 1 Then
                 Cursor.Hide()
                 Dim TestLCD2 As New PixelTest
                 TestLCD2.ShowDialog()
+                TestLCD2.Dispose()
                 TopInfoBar.Text = "End Of Test"
                 TopInfoBar.Visible = True
                 Update()
@@ -1772,7 +1777,7 @@ Public Class FullscreenForm
             ' Notes: File Lock & Item Resize Problems + Issues
             ' Need To Pass Through Exif Data To The Converted File
             GreyScaleMode = Not GreyScaleMode : TopInfoBar.Text = "Display Mode: "
-            If Not ImagePictureBox.Image Is Nothing Then ImagePictureBox.Image.Dispose()
+            If Not ImagePictureBox.Image Is Nothing Then ImagePictureBox.Image.Dispose() : ImagePictureBox.Image = Nothing
             ' The picture box keeps its size and position. Both paths give an image of the same
             ' pixel size as before, so the last layout still fits.
             If GreyScaleMode Then
@@ -1782,7 +1787,7 @@ Public Class FullscreenForm
                 Dim bmp As Bitmap = New Bitmap(img.Width, img.Height)
                 Dim g As Graphics = Graphics.FromImage(bmp)
                 For Each p As PropertyItem In img.PropertyItems
-                    bmp.SetPropertyItem(p)
+                    Try : bmp.SetPropertyItem(p) : Catch ex As NotSupportedException : End Try
                 Next
                 Dim attributes As New ImageAttributes()
                 attributes.SetColorMatrix(cm)

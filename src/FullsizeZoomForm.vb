@@ -375,7 +375,7 @@ Public Class FullsizeZoomForm
             ' A new Bitmap carries no metadata; the tags are copied so ShowExifInfo still finds
             ' them on the grey copy.
             For Each pi As PropertyItem In TempImage.PropertyItems
-                gBitmap1.SetPropertyItem(pi)
+                Try : gBitmap1.SetPropertyItem(pi) : Catch ex As NotSupportedException : End Try
             Next
 
             ' Each input channel feeds red, green and blue by the same weight, so every pixel

@@ -234,6 +234,7 @@ Partial Public Class MainForm
             TrialForm.BackColor = Me.BackColor
             TrialForm.Label1.BackColor = Me.BackColor
             Conf = TrialForm.ShowDialog()
+            TrialForm.Dispose()
             If Conf = 2 Then ExitProgramFlag = True
             UnlockTask()
         End If
@@ -405,12 +406,13 @@ Partial Public Class MainForm
             Directory.SetCurrentDirectory(RootPath)
             ProcessInitialFile()
         End If
+        Dialog.Dispose()
     End Sub
 
     Private Sub ProcessInitialFile()
         DisableSelectionFeatures = True
         Try
-            If ImagePictureBox.Image IsNot Nothing Then ImagePictureBox.Image.Dispose()
+            If ImagePictureBox.Image IsNot Nothing Then ImagePictureBox.Image.Dispose() : ImagePictureBox.Image = Nothing
             FilterMode = ""
             If CurrentFile.ToUpper.EndsWith(".JPG") Then FilterMode = "JPG"
             If CurrentFile.ToUpper.EndsWith(".TIF") Then FilterMode = "TIF"
@@ -566,7 +568,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub RenderCurrentImage()
-        If ImagePictureBox.Image IsNot Nothing Then ImagePictureBox.Image.Dispose()
+        If ImagePictureBox.Image IsNot Nothing Then ImagePictureBox.Image.Dispose() : ImagePictureBox.Image = Nothing
         Dim CurrentFileInfo As FileInfo
         If GreyScaleMode = True Then
             Dim GreyBitmap As Bitmap
@@ -575,8 +577,10 @@ Partial Public Class MainForm
             Dim SourceImage As Image = Image.FromFile(CurrentFile)
             GreyBitmap = New Bitmap(SourceImage.Width, SourceImage.Height)
             GreyGraphics = Graphics.FromImage(GreyBitmap)
+            ' Mono's GDI+ refuses property items on a bitmap made in memory (NotSupportedException);
+            ' such an item is left out, and the image is still drawn, shown or saved without it.
             For Each PropItem As PropertyItem In SourceImage.PropertyItems
-                GreyBitmap.SetPropertyItem(PropItem)
+                Try : GreyBitmap.SetPropertyItem(PropItem) : Catch ex As NotSupportedException : End Try
             Next
             GreyAttributes = New ImageAttributes()
             GreyAttributes.SetColorMatrix(cm)

@@ -415,6 +415,11 @@ Partial Public Class MainForm
     Private Sub ExitProgram()
         NotifyIcon1.Visible = False
         NotifyIcon1.Dispose()
+        ' Mono's message boxes belong to this window and are never disposed; they go before End,
+        ' where Mono's finalizer would fail on them.
+        For Each Owned As Form In OwnedForms
+            Owned.Dispose()
+        Next
         End
     End Sub
 
@@ -623,7 +628,7 @@ Partial Public Class MainForm
                     ' Copying the property items carries the file's metadata over to the new
                     ' bitmap.
                     For Each pi As PropertyItem In OriginalImage.PropertyItems
-                        GreyImage.SetPropertyItem(pi)
+                        Try : GreyImage.SetPropertyItem(pi) : Catch ex As NotSupportedException : End Try
                     Next
                     Dim ImageAttributes1 As New ImageAttributes
                     ImageAttributes1.SetColorMatrix(cm)
@@ -935,6 +940,7 @@ Partial Public Class MainForm
         Me.Update()
         Dim FullscreenDisplay As New FullscreenForm
         FullscreenDisplay.ShowDialog()
+        FullscreenDisplay.Dispose()
         If ExitProgramFlag Then
             Call ExitProgram()
         End If

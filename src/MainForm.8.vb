@@ -414,6 +414,7 @@ Partial Public Class MainForm
                 ' A result of 1 is DialogResult.OK, and any other way of closing the dialog skips
                 ' processing.
                 Conf = CInt(ProcessDialog.ShowDialog())
+                ProcessDialog.Dispose()
                 If Conf = 1 Then
                     LockTask()
                     ' Substring from LastIndexOf keeps the separator. RootPath "C:\Photos\Trip"
@@ -470,7 +471,7 @@ Partial Public Class MainForm
                                     ' Copies the source's property items (metadata) onto the new
                                     ' bitmap, so the encoder has them when the file is saved.
                                     For Each Item As PropertyItem In GreySource.PropertyItems
-                                        GreyBitmap.SetPropertyItem(Item)
+                                        Try : GreyBitmap.SetPropertyItem(Item) : Catch ex As NotSupportedException : End Try
                                     Next
                                     GreyAttributes = New ImageAttributes()
                                     ' cm must already hold the greyscale matrix, because it is
@@ -513,7 +514,7 @@ Partial Public Class MainForm
                                     ConvertedBitmap = New Bitmap(ConvertedSource.Width, ConvertedSource.Height)
                                     ConvertedGraphics = Graphics.FromImage(ConvertedBitmap)
                                     For Each Item As PropertyItem In ConvertedSource.PropertyItems
-                                        ConvertedBitmap.SetPropertyItem(Item)
+                                        Try : ConvertedBitmap.SetPropertyItem(Item) : Catch ex As NotSupportedException : End Try
                                     Next
                                     DrawRect = New Rectangle(0, 0, ConvertedSource.Width, ConvertedSource.Height)
                                     ' Drawn without attributes, so pixels are copied unchanged and
@@ -576,6 +577,7 @@ Partial Public Class MainForm
                         ReportDialog = New ProcessingReportDialog()
                         ReportDialog.BackColor = BackColor
                         Conf = CInt(ReportDialog.ShowDialog())
+                        ReportDialog.Dispose()
                         ' On OK, the viewer closes the current image and reopens on the first
                         ' matching file in the destination folder.
                         If Conf = 1 Then

@@ -215,6 +215,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
             ' My.Forms.
             FolderReportForm.BackColor = My.Forms.MainForm.BackColor
             FolderReportForm.ShowDialog()
+            FolderReportForm.Dispose()
         Else
             UnregisteredNagMsg()
         End If
@@ -597,6 +598,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
             Me.Update()
             Dim FullSizePhoto As New FullsizeZoomForm
             FullSizePhoto.ShowDialog()
+            FullSizePhoto.Dispose()
             ' The flag is read after the modal dialog returns. When it is set, ExitProgram runs
             ' before any opacity is restored.
             If ExitProgramFlag Then
@@ -630,6 +632,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
             Dim CalendarForm As New Calendar
             CalendarForm.BackColor = My.Forms.MainForm.BackColor
             CalendarForm.ShowDialog()
+            CalendarForm.Dispose()
         Else
             UnregisteredNagMsg()
         End If
@@ -639,6 +642,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
         Dim AboutBox As New AboutBoxForm
         AboutBox.BackColor = My.Forms.MainForm.BackColor
         AboutBox.ShowDialog()
+        AboutBox.Dispose()
     End Sub
 
     Private Sub MenuItem80_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem80.Click, MenuItem119.Click
@@ -654,12 +658,14 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
             Dlg.DescriptionLabel.BackColor = Me.BackColor
             ' Conf keeps the DialogResult as an Integer, and only OK starts the test.
             Conf = Dlg.ShowDialog()
+            Dlg.Dispose()
             If (Conf = DialogResult.OK) Then
                 ' Cursor.Hide and Cursor.Show keep a count, so each Hide needs a matching Show.
                 ' Both calls sit in this branch.
                 Cursor.Hide()
                 Dim TestLCDForm As New PixelTest
                 TestLCDForm.ShowDialog()
+                TestLCDForm.Dispose()
                 MessageLabel.Text = "End Of Test"
                 MessageLabel.Visible = True
 

@@ -66,6 +66,7 @@ Public Class MenuTests
         Ui.Run(Sub()
                    MainForm.RegisteredVersion = True
                    Dim Folder As String = MakeFolder("edit", "a.jpg", "b.jpg", "c.jpg")
+                   AddExif(Path.Combine(Folder, "b.jpg"), "Canon EOS 400D", "2004:01:26 17:25:05")
                    Dim Destination As String = Path.Combine(MainForm.MyPicturesFolder, "Picture Viewer Pro", "edit [Greyscale Bmp]")
                    If Directory.Exists(Destination) Then Directory.Delete(Destination, True)
                    Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))

@@ -185,13 +185,24 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
-    Public Sub AnInternalErrorIsReportedAndMailed()
+    Public Sub ACorruptImageEndsTheProgramWhenOpenedAndIsReportedAndMailedWhenSteppedOnto()
+        Dim Corrupt(60000) As Byte
+        Dim Folder As String = MakeFolder("crash", "a.jpg", "b.jpg")
+        Call New Random(7).NextBytes(Corrupt)
+        File.WriteAllBytes(Path.Combine(Folder, "b.jpg"), Corrupt)
         Ui.Run(Sub()
-                   Dim Folder As String = MakeFolder("crash", "a.jpg", "b.jpg")
-                   File.WriteAllText(Path.Combine(Folder, "b.jpg"), "not an image")
+                   WhenOpenDialogShown(Path.Combine(Folder, "b.jpg"))
+                   Dim Opened As List(Of String) = WhenMessagesShown("OK", "No")
+                   ' Once the message is answered the program ends itself (End), so it is checked
+                   ' as the process exits.
+                   AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not Opened(0).EndsWith("The file trying to be opened is probably corrupt.") Then Environment.FailFast(Opened(0))
+                   Press(Window, Keys.O)
+                   Throw New Exception("Opening a corrupt image did not end the program.")
+               End Sub)
+        Ui.Run(Sub()
                    Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
                    Dim Messages As List(Of String) = WhenMessagesShown("OK", "Yes", "OK")
-                   Window.BeginInvoke(Sub() Press(Window, Keys.PageDown))
+                   PostKey(Window, Keys.PageDown)
                    WaitFor(Function() Messages.Count = 3)
                    Assert.Contains("Exception Details:", Messages(1))
                    Assert.Equal("The error report has been sent. Thank You!", Messages(2))

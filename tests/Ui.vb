@@ -56,13 +56,6 @@ Public Module Ui
         Stage += 1
         If Stage <> CInt(Environment.GetEnvironmentVariable(StageVariable)) Then Return
         If Stage = 1 Then ForgetSettings()
-        ' Dialogs shown with ShowDialog and never disposed stay owned by the main window; at exit
-        ' Mono would finalize them after the window's fonts and fail, so they go first.
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
-                                                            For Each Owned As Form In Window.OwnedForms
-                                                                Owned.Dispose()
-                                                            Next
-                                                        End Sub
         If BeforeStart IsNot Nothing Then BeforeStart()
         If OnNag Is Nothing Then OnNag = Sub(Nag) Nag.OK_Button.PerformClick()
         WhenShown(Of TrialForm)(OnNag)
@@ -70,6 +63,8 @@ Public Module Ui
                  Sub()
                      Try
                          Body()
+                         ' The program ends as a user ends it, through its own exit.
+                         Press(Window, Keys.Escape)
                          Environment.Exit(0)
                      Catch ex As Exception
                          Console.Error.WriteLine(ex)
@@ -202,6 +197,16 @@ Public Module Ui
     ''' </summary>
     Public Sub Press(ByVal Target As Form, ByVal Key As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {New KeyEventArgs(Key)})
+    End Sub
+
+    ''' <summary>
+    ''' A key posted to a form's message queue, as the keyboard sends it: an error it raises goes to
+    ''' the application's handler, as a user's key's would.
+    ''' </summary>
+    Public Sub PostKey(ByVal Target As Form, ByVal Key As Keys)
+        Dim WindowsForms As Assembly = GetType(Control).Assembly
+        Dim Message As Type = WindowsForms.GetType("System.Windows.Forms.Msg")
+        WindowsForms.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(IntPtr), Message, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {Target.Handle, [Enum].ToObject(Message, &H100), New IntPtr(Key), IntPtr.Zero})
     End Sub
 
     ''' <summary>

@@ -100,6 +100,22 @@ Public Class ViewingTests
     End Sub
 
     <Fact>
+    Public Sub GreyscaleTurnsAPhotoWithExifGreyAndBack()
+        Ui.Run(Sub()
+                   MainForm.RegisteredVersion = True
+                   Dim Folder As String = MakeFolder("greyscale", "a.jpg")
+                   AddExif(Path.Combine(Folder, "a.jpg"), "Canon EOS 400D", "2004:01:26 17:25:05")
+                   Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
+                   Press(Window, Keys.G)
+                   Dim Pixel As Color = DirectCast(Window.ImagePictureBox.Image, Bitmap).GetPixel(10, 10)
+                   Assert.True(Pixel.R = Pixel.G AndAlso Pixel.G = Pixel.B, Pixel.ToString())
+                   Press(Window, Keys.G)
+                   Pixel = DirectCast(Window.ImagePictureBox.Image, Bitmap).GetPixel(10, 10)
+                   Assert.True(Pixel.B > Pixel.R + 50, Pixel.ToString())
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AspectRatioModeFitsTheImageToTheViewAndBack()
         Ui.Run(Sub()
                    Dim Folder As String = MakeFolder("aspect", "a.jpg")
