@@ -434,7 +434,7 @@ Public Class FullsizeZoomForm
             Case Keys.Z
                 ' The image is disposed before Close so the file is released; Z returns to the
                 ' main window.
-                FullsizePictureBox.Image.Dispose()
+                FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
                 Me.Close()
             Case Keys.X
                 ShowExifInfo()
@@ -443,7 +443,7 @@ Public Class FullsizeZoomForm
             Case Keys.Escape
                 ' The flag is set before Close so MainForm sees it when this form closes.
                 MainForm.ExitProgramFlag = True
-                FullsizePictureBox.Image.Dispose()
+                FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
                 Me.Close()
         End Select
     End Sub
@@ -460,12 +460,12 @@ ByVal e As System.Windows.Forms.MouseEventArgs) _
 Handles FullsizePictureBox.MouseDown
         If e.Button = MouseButtons.XButton1 Then ShowExifInfo()
         If e.Button = MouseButtons.Left Or e.Button = MouseButtons.Right Then
-            FullsizePictureBox.Image.Dispose()
+            FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
             Me.Close()
         End If
         If e.Button = MouseButtons.XButton2 Then
             MainForm.ExitProgramFlag = True
-            FullsizePictureBox.Image.Dispose()
+            FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
             Me.Close()
         End If
     End Sub
@@ -478,12 +478,12 @@ ByVal e As System.Windows.Forms.MouseEventArgs) _
 Handles Me.MouseDown
         If e.Button = MouseButtons.XButton1 Then ShowExifInfo()
         If e.Button = MouseButtons.Left Or e.Button = MouseButtons.Right Then
-            FullsizePictureBox.Image.Dispose()
+            FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
             Me.Close()
         End If
         If e.Button = MouseButtons.XButton2 Then
             MainForm.ExitProgramFlag = True
-            FullsizePictureBox.Image.Dispose()
+            FullsizePictureBox.Image.Dispose() : FullsizePictureBox.Image = Nothing
             Me.Close()
         End If
     End Sub

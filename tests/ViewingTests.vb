@@ -89,12 +89,17 @@ Public Class ViewingTests
                    Dim Folder As String = MakeFolder("zoom", "a.jpg")
                    Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
                    Dim Zoomed As Size
+                   Dim Messages As List(Of String) = WhenMessagesShown("OK")
                    WhenShown(Of FullsizeZoomForm)(Sub(Zoom)
                                                       Zoomed = Zoom.FullsizePictureBox.Size
+                                                      ' The EXIF message belongs to the zoom view,
+                                                      ' which is disposed once it closes.
+                                                      Press(Zoom, Keys.X)
                                                       Press(Zoom, Keys.Z)
                                                   End Sub)
                    Press(Window, Keys.Z)
                    Assert.Equal(New Size(1200, 800), Zoomed)
+                   Assert.Equal("No EXIF Data Stored In This Image.", Messages(0))
                    Assert.Equal("Returned To Windowed Mode", Window.MessageLabel.Text)
                End Sub)
     End Sub
