@@ -186,15 +186,13 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub ACorruptImageEndsTheProgramWhenOpenedAndIsReportedAndMailedWhenSteppedOnto()
-        Dim Corrupt(60000) As Byte
         Dim Folder As String = MakeFolder("crash", "a.jpg", "b.jpg")
-        Call New Random(7).NextBytes(Corrupt)
-        File.WriteAllBytes(Path.Combine(Folder, "b.jpg"), Corrupt)
+        File.WriteAllText(Path.Combine(Folder, "b.jpg"), "not an image")
         Ui.Run(Sub()
                    WhenOpenDialogShown(Path.Combine(Folder, "b.jpg"))
                    Dim Opened As List(Of String) = WhenMessagesShown("OK", "No")
                    ' Once the message is answered the program ends itself (End), so it is checked
-                   ' as the process exits.
+                   ' as the process exits; a crash report in its place is declined.
                    AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not Opened(0).EndsWith("The file trying to be opened is probably corrupt.") Then Environment.FailFast(Opened(0))
                    Press(Window, Keys.O)
                    Throw New Exception("Opening a corrupt image did not end the program.")
