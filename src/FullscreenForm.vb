@@ -558,7 +558,9 @@ Public Class FullscreenForm
                                     Update()
 
                                     ' Go Through Metadata Collection & Transfer Into New Image
-                                    Dim img As Image = Image.FromFile(FilteredFiles(j), True)
+                                    ' A file that is no loadable image is passed over, as a failed copy is.
+                                    Dim img As Image
+                                    Try : img = Image.FromFile(FilteredFiles(j), True) : Catch ex As Exception : Continue For : End Try
                                     Dim bmp As Bitmap = New Bitmap(img.Width, img.Height)
                                     Dim g As Graphics = Graphics.FromImage(bmp)
                                     For Each p As PropertyItem In img.PropertyItems
@@ -570,6 +572,7 @@ Public Class FullscreenForm
                                                 New Rectangle(0, 0, img.Width, img.Height), _
                                                 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, attributes)
                                     g.Dispose()
+                                    attributes.Dispose()
                                     img.Dispose()
 
                                     TopInfoBar.ForeColor = Color.Red
@@ -603,11 +606,13 @@ Public Class FullscreenForm
                                         End Select
                                     Catch ex As Exception
                                     End Try
+                                    bmp.Dispose()
                                 Case "Converted " & ProcessingFiletype.Substring(1, 1).ToUpper & ProcessingFiletype.Substring(2)
                                     TopInfoBar.Text = "Converting File: " & IO.Path.GetFileName(FilteredFiles(j)) & CombinedName
                                     Update()
                                     Sleep(150)
-                                    Dim img As Image = Image.FromFile(FilteredFiles(j), True)
+                                    Dim img As Image
+                                    Try : img = Image.FromFile(FilteredFiles(j), True) : Catch ex As Exception : Continue For : End Try
                                     Dim bmp As Bitmap = New Bitmap(img.Width, img.Height)
                                     Dim g As Graphics = Graphics.FromImage(bmp)
                                     ' Copied as in the greyscale branch, so the converted file
@@ -638,11 +643,13 @@ Public Class FullscreenForm
                                         End Select
                                     Catch ex As Exception
                                     End Try
+                                    bmp.Dispose()
                             End Select
                         End If
-                        ' Checked after every index, marked or not. Setting j to MaxIndex ends the
-                        ' loop at the next Next. If Q and Escape are both down, both flags are set
-                        ' and the QuitFlag branch below runs.
+                        ' Checked after every index, marked or not, but not after a file passed
+                        ' over as no image. Setting j to MaxIndex ends the loop at the next Next.
+                        ' If Q and Escape are both down, both flags are set and the QuitFlag
+                        ' branch below runs.
                         If IsKeyPressed(Keys.Q) Then
                             j = MaxIndex : QuitFlag = True
                         End If
@@ -679,8 +686,7 @@ Public Class FullscreenForm
                         Update()
 
                         ' The viewer then moves to the output folder. The new listing keeps only
-                        ' files ending in ProcessingFiletype and must find at least one, since
-                        ' element 0 is read.
+                        ' files ending in ProcessingFiletype; with none, the window opens nothing.
                         If Conf = 1 Then
                             Cursor.Show()
                             Update()
@@ -688,7 +694,7 @@ Public Class FullscreenForm
                             ImagePictureBox.Image.Dispose()
                             RootPath = DirectoryName.TrimEnd(Path.DirectorySeparatorChar)
                             FilteredFiles = GetFolderFiles(RootPath, "*" & ProcessingFiletype)
-                            CurrentFile = FilteredFiles(0)
+                            CurrentFile = If(FilteredFiles.Length > 0, FilteredFiles(0), "")
                             Directory.SetCurrentDirectory(RootPath)
                             Close()
                         End If
@@ -777,7 +783,7 @@ Public Class FullscreenForm
                             Else
                                 GenString = GenString.Substring(5, 2) & "/" & GenString.Substring(8, 2) & "/" & GenString.Substring(0, 4) & " At" & GenString.Substring(10)
                             End If
-                            ' Hour 18 becomes 6 with PM, 12 stays 12 with PM, and 00 becomes 0
+                            ' Hour 18 becomes 6 with PM, 12 stays 12 with PM, and 00 becomes 12
                             ' with AM. The leading zero is dropped because the hour is rebuilt
                             ' from an Integer. A string too short for these Substring calls
                             ' throws, and the per-item Try leaves the line out.
@@ -786,6 +792,7 @@ Public Class FullscreenForm
                                 If HourInt > 12 Then HourInt -= 12
                                 GenString = GenString.Substring(0, 14) & HourInt & GenString.Substring(16) & " PM"
                             Else
+                                If HourInt = 0 Then HourInt = 12
                                 GenString = GenString.Substring(0, 14) & HourInt & GenString.Substring(16) & " AM"
                             End If
                             Output &= "Shot Taken: " & GenString
@@ -867,6 +874,7 @@ Public Class FullscreenForm
                                     If HourInt > 12 Then HourInt -= 12
                                     GenString = GenString.Substring(0, 11) & HourInt & GenString.Substring(13) & " PM"
                                 Else
+                                    If HourInt = 0 Then HourInt = 12
                                     GenString = GenString.Substring(0, 11) & HourInt & GenString.Substring(13) & " AM"
                                 End If
                                 Output &= "Date And Time:" & vbTab & GenString & vbNewLine
@@ -972,8 +980,8 @@ Public Class FullscreenForm
                             Output &= "Exposure Bias:" & vbTab & dblTemp.ToString("0.00") & vbNewLine
                         Case "9207" ' Metering Mode
                             Select Case BitConverter.ToInt16(p.Value, 0)
-                                Case 1 : GenString = "CW Average"
-                                Case 2 : GenString = "Average"
+                                Case 1 : GenString = "Average"
+                                Case 2 : GenString = "CW Average"
                                 Case 3 : GenString = "Spot"
                                 Case 4 : GenString = "Multi-spot"
                                 Case 5 : GenString = "Evaluative"
@@ -997,7 +1005,7 @@ Public Class FullscreenForm
                             End Select
                             Output &= "White Balance:" & vbTab & GenString & vbNewLine
                         Case "9209" ' Flash Information
-                            Select Case BitConverter.ToInt16(p.Value, 0)
+                            Select Case BitConverter.ToInt16(p.Value, 0) And 7
                                 Case 1 : GenString = "Flash Fired"
                                 Case 5 : GenString = "Flash Fired But Strobe Return Light Not Detected"
                                 Case 7 : GenString = "Flash Fired And Strobe Return Light Detected"
@@ -1406,6 +1414,7 @@ Public Class FullscreenForm
                                     If HourInt > 12 Then HourInt -= 12
                                     DateTakenStr = DateTakenStr.Substring(0, 11) & HourInt & DateTakenStr.Substring(13) & " PM"
                                 Else
+                                    If HourInt = 0 Then HourInt = 12
                                     DateTakenStr = DateTakenStr.Substring(0, 11) & HourInt & DateTakenStr.Substring(13) & " AM"
                                 End If
                                 SubTextField = Replace(" [Taken " & DateTakenStr & "] ", vbNullChar, "")
@@ -1481,7 +1490,7 @@ Public Class FullscreenForm
                         Case "8827" ' ISO [Equivalent]
                             FlashStr = ", ISO " & BitConverter.ToInt16(p.Value, 0).ToString()
                         Case "9209" ' Flash Information
-                            Select Case BitConverter.ToInt16(p.Value, 0)
+                            Select Case BitConverter.ToInt16(p.Value, 0) And 1
                                 Case 1 : ProgramStr = ", With Flash"
                                 Case Else : ProgramStr = ", No Flash"
                             End Select
@@ -1845,10 +1854,10 @@ Public Class FullscreenForm
                 End If
             End If
         Next
-        SlideShowStatus = True : Call ShowStatus() : Update()
+        Call ShowStatus() : Update()
         ' Read once here, so changing RepeatSlideShow after this point does not affect this run;
-        ' CheckMainKeys has no R key.
-        FinishedFlag = RepeatSlideShow
+        ' CheckMainKeys has no R key. A Q or Escape in the first delay leaves no repeat.
+        FinishedFlag = RepeatSlideShow And SlideShowStatus
 
         Do
             ' Advances until the last file; the loop after it holds the last slide for one more

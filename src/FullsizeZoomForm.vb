@@ -99,6 +99,7 @@ Public Class FullsizeZoomForm
                                     If SVD1 > 12 Then SVD1 = SVD1 - 12
                                     SVD = SVD.Substring(0, 11) & SVD1 & SVD.Substring(13) & " PM"
                                 Else
+                                    If SVD1 = 0 Then SVD1 = 12
                                     SVD = SVD.Substring(0, 11) & SVD1 & SVD.Substring(13) & " AM"
                                 End If
                                 ExifDescription &= "Date And Time:" & vbTab & SVD & vbNewLine
@@ -264,9 +265,9 @@ Public Class FullsizeZoomForm
                         Case &H9207  '****Metering Mode
                             Select Case BitConverter.ToInt16(pi.Value, 0)
                                 Case 1
-                                    Exifs = "CW Average"
-                                Case 2
                                     Exifs = "Average"
+                                Case 2
+                                    Exifs = "CW Average"
                                 Case 3
                                     Exifs = "Spot"
                                 Case 4
@@ -306,7 +307,7 @@ Public Class FullsizeZoomForm
                             End Select
                             ExifDescription &= "White Balance:" & vbTab & Exifs & vbNewLine
                         Case &H9209  '****Flash
-                            Select Case BitConverter.ToInt16(pi.Value, 0)
+                            Select Case BitConverter.ToInt16(pi.Value, 0) And 7
                                 Case 1
                                     Exifs = "Flash Fired"
                                 Case 5
@@ -400,6 +401,7 @@ Public Class FullsizeZoomForm
 
             FullsizePictureBox.Image = gBitmap1
             gGraphics.Dispose()
+            ImgAttrib.Dispose()
             ' Image.FromFile keeps the file locked until the image is disposed; the grey bitmap
             ' does not depend on it.
             TempImage.Dispose()

@@ -167,7 +167,7 @@ Partial Public Class MainForm
             Case PlatformID.Win32Windows
                 Select Case OS.Version.Minor
                     Case 0 : Return "Windows 95"
-                    Case 10 : If OS.Version.Revision.ToString() = "2222A" Then Return "Windows 98 2nd Edition" Else Return "Windows 98"
+                    Case 10 : If OS.Version.Build = 2222 Then Return "Windows 98 2nd Edition" Else Return "Windows 98"
                     Case 90 : Return "Windows Me"
                     Case Else : Return "Unknown OS"
                 End Select
@@ -587,6 +587,7 @@ Partial Public Class MainForm
             GreyGraphics.DrawImage(SourceImage, New Rectangle(0, 0, SourceImage.Width, SourceImage.Height), 0, 0, SourceImage.Width, SourceImage.Height, GraphicsUnit.Pixel, GreyAttributes)
             ImagePictureBox.Image = GreyBitmap
             GreyGraphics.Dispose()
+            GreyAttributes.Dispose()
             SourceImage.Dispose()
         Else
             ImagePictureBox.Image = Image.FromFile(CurrentFile)

@@ -465,7 +465,8 @@ Partial Public Class MainForm
                                 Case "Greyscale " & ProcessingFiletype.Substring(1, 1).ToUpper() & ProcessingFiletype.Substring(2)
                                     MessageLabel.Text = "Converting File: " & Path.GetFileName(FilteredFiles(i)) & PercentText
                                     Me.Update()
-                                    GreySource = Image.FromFile(FilteredFiles(i), True)
+                                    ' A file that is no loadable image is passed over, as a failed copy is.
+                                    Try : GreySource = Image.FromFile(FilteredFiles(i), True) : Catch ex As Exception : Continue For : End Try
                                     GreyBitmap = New Bitmap(GreySource.Width, GreySource.Height)
                                     GreyGraphics = Graphics.FromImage(GreyBitmap)
                                     ' Copies the source's property items (metadata) onto the new
@@ -483,6 +484,7 @@ Partial Public Class MainForm
                                     DrawRect = New Rectangle(0, 0, GreySource.Width, GreySource.Height)
                                     GreyGraphics.DrawImage(GreySource, DrawRect, 0, 0, GreySource.Width, GreySource.Height, GraphicsUnit.Pixel, GreyAttributes)
                                     GreyGraphics.Dispose()
+                                    GreyAttributes.Dispose()
                                     ' Image.FromFile keeps the source file open until it is
                                     ' disposed, and disposing here releases it before the save.
                                     GreySource.Dispose()
@@ -506,11 +508,12 @@ Partial Public Class MainForm
                                         End Select
                                     Catch ex As Exception
                                     End Try
+                                    GreyBitmap.Dispose()
                                 Case "Converted " & ProcessingFiletype.Substring(1, 1).ToUpper() & ProcessingFiletype.Substring(2)
                                     MessageLabel.Text = "Converting File: " & Path.GetFileName(FilteredFiles(i)) & PercentText
                                     Me.Update()
                                     Sleep(150)
-                                    ConvertedSource = Image.FromFile(FilteredFiles(i), True)
+                                    Try : ConvertedSource = Image.FromFile(FilteredFiles(i), True) : Catch ex As Exception : Continue For : End Try
                                     ConvertedBitmap = New Bitmap(ConvertedSource.Width, ConvertedSource.Height)
                                     ConvertedGraphics = Graphics.FromImage(ConvertedBitmap)
                                     For Each Item As PropertyItem In ConvertedSource.PropertyItems
@@ -540,11 +543,12 @@ Partial Public Class MainForm
                                         End Select
                                     Catch ex As Exception
                                     End Try
+                                    ConvertedBitmap.Dispose()
                             End Select
                         End If
                         ' Setting i to MaxIndex makes Next step past the bound, so the loop ends
                         ' after the current file. Q and Escape are checked once per index, whether
-                        ' or not that file is marked.
+                        ' or not that file is marked, but not after a file passed over as no image.
                         If IsKeyPressed(Keys.Q) Then
                             i = MaxIndex
                             QuitFlag = True
@@ -584,10 +588,11 @@ Partial Public Class MainForm
                             FormImageClose()
                             RootPath = DestinationFolder.TrimEnd(Path.DirectorySeparatorChar)
                             ' A three-character extension pattern also matches longer extensions,
-                            ' so "*.tif" picks up ".tiff" as well. FilteredFiles(0) needs at least
-                            ' one match. In Copy mode the pattern still uses ProcessingFiletype.
+                            ' so "*.tif" picks up ".tiff" as well. With no match the file name is
+                            ' empty, and ProcessInitialFile opens nothing. In Copy mode the pattern
+                            ' still uses ProcessingFiletype.
                             FilteredFiles = GetFolderFiles(RootPath, "*" & ProcessingFiletype)
-                            CurrentFile = FilteredFiles(0)
+                            CurrentFile = If(FilteredFiles.Length > 0, FilteredFiles(0), "")
                             ' The current directory must follow RootPath, because the size total
                             ' at the start of processing resolves bare file names against it.
                             Directory.SetCurrentDirectory(RootPath)

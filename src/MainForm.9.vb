@@ -51,6 +51,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 ' before " PM" and is removed after the loop.
                                 EXIFstrDate = EXIFstrDate.Substring(0, 14) & EXIFTimeInt & EXIFstrDate.Substring(16) & " PM"
                             Else
+                                If EXIFTimeInt = 0 Then EXIFTimeInt = 12
                                 EXIFstrDate = EXIFstrDate.Substring(0, 14) & EXIFTimeInt & EXIFstrDate.Substring(16) & " AM"
                             End If
                             EXIFstr &= "Shot Taken: " & EXIFstrDate
@@ -331,6 +332,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 ' stay in step with the date layout built above.
                                 EXIFVStr = EXIFVStr.Substring(0, 11) & EXIFTimeInt & EXIFVStr.Substring(13) & " PM"
                             Else
+                                If EXIFTimeInt = 0 Then EXIFTimeInt = 12
                                 EXIFVStr = EXIFVStr.Substring(0, 11) & EXIFTimeInt & EXIFVStr.Substring(13) & " AM"
                             End If
                             EXIFstr &= "Date And Time:" & Chr(9) & EXIFVStr & vbNewLine
@@ -453,9 +455,9 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                         Case "9207" 'Metering Mode
                             Select Case BitConverter.ToInt16(Exif.Value, 0)
                                 Case 1
-                                    EXIFVStr = "CW Average"
-                                Case 2
                                     EXIFVStr = "Average"
+                                Case 2
+                                    EXIFVStr = "CW Average"
                                 Case 3
                                     EXIFVStr = "Spot"
                                 Case 4
@@ -497,9 +499,10 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                             EXIFstr &= "White Balance:" & Chr(9) & EXIFVStr & vbNewLine
 
                         Case "9209" 'Flash Status
-                            ' Only 1, 5 and 7 read as fired, and any other value shows as no
-                            ' flash.
-                            Select Case BitConverter.ToInt16(Exif.Value, 0)
+                            ' Bit 0 is the flash firing and bits 1-2 the strobe return; the
+                            ' mode bits above them are left out, so 9 (fired in forced mode)
+                            ' reads as 1.
+                            Select Case BitConverter.ToInt16(Exif.Value, 0) And 7
                                 Case 1
                                     EXIFVStr = "Flash Fired"
                                 Case 5

@@ -38,6 +38,7 @@ Public Class Registry
         _Reg = hKey.OpenSubKey(regPath, True)
         If Not _Reg Is Nothing Then
             _Reg.DeleteValue(keyValue, False)
+            _Reg.Close()
         End If
     End Sub
 

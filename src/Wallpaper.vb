@@ -81,6 +81,7 @@ Public Class Wallpaper
                                 grx.DrawImage(imgOriginal, New Rectangle(0, 0, imgOriginal.Width, imgOriginal.Height), 0, 0, imgOriginal.Width, imgOriginal.Height, GraphicsUnit.Pixel, iaAttributes)
                                 _imgPicture = bmpGreyscale
                                 grx.Dispose()
+                                iaAttributes.Dispose()
                                 imgOriginal.Dispose()
                             Else
                                 _imgPicture = Image.FromFile(PicturePath, True)
@@ -100,6 +101,7 @@ Public Class Wallpaper
 
                             _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "Current Wallpaper.Bmp"
                             _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
+                            _imgPicture.Dispose()
 
                         End If
                     Else
@@ -118,6 +120,7 @@ Public Class Wallpaper
                             grx.DrawImage(imgOriginal, New Rectangle(0, 0, imgOriginal.Width, imgOriginal.Height), 0, 0, imgOriginal.Width, imgOriginal.Height, GraphicsUnit.Pixel, iaAttributes)
                             _imgPicture = bmpGreyscale
                             grx.Dispose()
+                            iaAttributes.Dispose()
                             imgOriginal.Dispose()
                         Else
                             _imgPicture = Image.FromFile(PicturePath, True)
@@ -132,6 +135,7 @@ Public Class Wallpaper
 
                         _PictureBmp = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & CopyFolder & "Current Wallpaper.Bmp"
                         _imgPicture.Save(_PictureBmp, Imaging.ImageFormat.Bmp)
+                        _imgPicture.Dispose()
                     End If
 
                     ' The style values written above take effect with this call; the flags save

@@ -65,18 +65,26 @@ Public Class MenuTests
     Public Sub TheEditMenuSelectsAndProcessesInGreyscale()
         Ui.Run(Sub()
                    MainForm.RegisteredVersion = True
+                   ' Opens a.jpg of a folder, marks every other file, and answers the processing
+                   ' dialogs with the buttons picked.
+                   Dim MarkTheOthers As Action(Of String, Func(Of ProcessingDialog, Button), Func(Of ProcessingReportDialog, Button)) =
+                       Sub(Source, Mode, Answer)
+                           Window.NewInstanceHandler(Path.Combine(Source, "a.jpg"))
+                           Window.MenuItem86.PerformClick()
+                           Window.MenuItem87.PerformClick()
+                           WhenShown(Of ProcessingDialog)(Sub(Dialog)
+                                                              Mode(Dialog).PerformClick()
+                                                              Dialog.OK_Button.PerformClick()
+                                                          End Sub)
+                           WhenShown(Of ProcessingReportDialog)(Sub(Dialog) Answer(Dialog).PerformClick())
+                       End Sub
                    Dim Folder As String = MakeFolder("edit", "a.jpg", "b.jpg", "c.jpg")
                    AddExif(Path.Combine(Folder, "b.jpg"), "Canon EOS 400D", "2004:01:26 17:25:05")
+                   ' A marked file that is no image is passed over.
+                   File.WriteAllText(Path.Combine(Folder, "d.jpg"), "not an image")
                    Dim Destination As String = Path.Combine(MainForm.MyPicturesFolder, "Picture Viewer Pro", "edit [Greyscale Bmp]")
                    If Directory.Exists(Destination) Then Directory.Delete(Destination, True)
-                   Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
-                   Window.MenuItem86.PerformClick()
-                   Window.MenuItem87.PerformClick()
-                   WhenShown(Of ProcessingDialog)(Sub(Dialog)
-                                                      Dialog.GreyscaleButton.PerformClick()
-                                                      Dialog.OK_Button.PerformClick()
-                                                  End Sub)
-                   WhenShown(Of ProcessingReportDialog)(Sub(Dialog) Dialog.Cancel_Button.PerformClick())
+                   MarkTheOthers(Folder, Function(Dialog) Dialog.GreyscaleButton, Function(Report) Report.Cancel_Button)
                    Window.MenuItem89.PerformClick()
                    Assert.Equal({"b.bmp", "c.bmp"}, Directory.GetFiles(Destination).Select(Function(Copy) Path.GetFileName(Copy)).OrderBy(Function(Name) Name).ToArray())
                    Using Grey As New Bitmap(Path.Combine(Destination, "b.bmp"))
@@ -84,6 +92,20 @@ Public Class MenuTests
                        Assert.True(Pixel.R = Pixel.G AndAlso Pixel.G = Pixel.B, Pixel.ToString())
                    End Using
                    Assert.Equal(Folder, Window.CurrentFolderTextbox.Text)
+                   ' Converting nothing but a file that is no image leaves no image to open, from the
+                   ' window and from fullscreen, which hands the opening back to the window.
+                   Dim NoImage As String = MakeFolder("edit nothing", "a.jpg")
+                   File.WriteAllText(Path.Combine(NoImage, "b.jpg"), "not an image")
+                   Destination = Path.Combine(MainForm.MyPicturesFolder, "Picture Viewer Pro", "edit nothing [Converted Jpg]")
+                   If Directory.Exists(Destination) Then Directory.Delete(Destination, True)
+                   MarkTheOthers(NoImage, Function(Dialog) Dialog.ConvertButton, Function(Report) Report.OK_Button)
+                   Window.MenuItem89.PerformClick()
+                   Assert.False(MainForm.ImageOpen)
+                   MarkTheOthers(NoImage, Function(Dialog) Dialog.ConvertButton, Function(Report) Report.OK_Button)
+                   WhenShown(Of FullscreenForm)(Sub(Fullscreen) Press(Fullscreen, Keys.Insert))
+                   Press(Window, Keys.F)
+                   Assert.False(MainForm.ImageOpen)
+                   Assert.Empty(Directory.GetFiles(Destination))
                End Sub)
     End Sub
 

@@ -251,10 +251,10 @@ Public Module Ui
     End Function
 
     ''' <summary>
-    ''' Gives a JPEG file the EXIF tags a camera writes: the model (0x0110) and the date the shot
-    ''' was taken (0x9003, as "2004:01:26 17:25:05").
+    ''' Gives a JPEG file the EXIF tags a camera writes: the model (0x0110), the date the shot was
+    ''' taken (0x9003, as "2004:01:26 17:25:05"), the metering mode (0x9207) and the flash (0x9209).
     ''' </summary>
-    Public Sub AddExif(ByVal FileName As String, ByVal Model As String, ByVal Taken As String)
+    Public Sub AddExif(ByVal FileName As String, ByVal Model As String, ByVal Taken As String, Optional ByVal MeteringMode As Integer = 0, Optional ByVal Flash As Integer = 0)
         Dim Data As New List(Of Byte)
         Dim Entry As Action(Of Integer, Integer, Integer, Integer) =
             Sub(Tag, Type, Count, Value)
@@ -264,12 +264,14 @@ Public Module Ui
                 Data.AddRange(BitConverter.GetBytes(Value))
             End Sub
         ' The TIFF header, IFD0 (the model and the Exif IFD's place) at 8, the Exif IFD at 38, then
-        ' the texts from 56.
+        ' the texts from 80.
         Data.AddRange(New Byte() {73, 73, 42, 0, 8, 0, 0, 0, 2, 0})
-        Entry(&H110, 2, Model.Length + 1, 56)
+        Entry(&H110, 2, Model.Length + 1, 80)
         Entry(&H8769, 4, 1, 38)
-        Data.AddRange(New Byte() {0, 0, 0, 0, 1, 0})
-        Entry(&H9003, 2, Taken.Length + 1, 56 + Model.Length + 1)
+        Data.AddRange(New Byte() {0, 0, 0, 0, 3, 0})
+        Entry(&H9003, 2, Taken.Length + 1, 80 + Model.Length + 1)
+        Entry(&H9207, 3, 1, MeteringMode)
+        Entry(&H9209, 3, 1, Flash)
         Data.AddRange(New Byte() {0, 0, 0, 0})
         Data.AddRange(Text.Encoding.ASCII.GetBytes(Model & vbNullChar & Taken & vbNullChar))
         Dim Segment As New List(Of Byte)(New Byte() {&HFF, &HE1, CByte((Data.Count + 8) \ 256), CByte((Data.Count + 8) Mod 256), 69, 120, 105, 102, 0, 0})

@@ -202,15 +202,38 @@ Public Class ViewingTests
     End Sub
 
     <Fact>
-    Public Sub ShotTakenAndCameraModelComeFromTheExifData()
+    Public Sub ShotTakenCameraModelAndExifInfoComeFromTheExifData()
         Ui.Run(Sub()
                    Dim Folder As String = MakeFolder("exif", "a.jpg")
-                   AddExif(Path.Combine(Folder, "a.jpg"), "Canon EOS 400D", "2004:01:26 17:25:05")
+                   ' Average metering (1), and a flash that fired in forced mode (9).
+                   AddExif(Path.Combine(Folder, "a.jpg"), "Canon EOS 400D", "2004:01:26 17:25:05", 1, 9)
                    Window.NewInstanceHandler(Path.Combine(Folder, "a.jpg"))
                    Press(Window, Keys.OemQuestion)
                    Assert.Equal("Shot Taken: 26/01/2004 At 5:25:05 PM", Window.MessageLabel.Text)
                    Press(Window, Keys.Oemcomma)
                    Assert.Equal("Camera Model: Canon EOS 400D", Window.MessageLabel.Text)
+                   ' The EXIF info of the window, of fullscreen and of the zoom view.
+                   MainForm.RegisteredVersion = True
+                   Dim Messages As List(Of String) = WhenMessagesShown("OK", "OK", "OK")
+                   Press(Window, Keys.X)
+                   Dim InfoBar As String = Nothing
+                   WhenShown(Of FullscreenForm)(Sub(Fullscreen)
+                                                    InfoBar = Fullscreen.BottomInfoBar.Text
+                                                    Press(Fullscreen, Keys.X)
+                                                    Press(Fullscreen, Keys.F)
+                                                End Sub)
+                   Press(Window, Keys.F)
+                   WhenShown(Of FullsizeZoomForm)(Sub(Zoom)
+                                                      Press(Zoom, Keys.X)
+                                                      Press(Zoom, Keys.Z)
+                                                  End Sub)
+                   Press(Window, Keys.Z)
+                   Assert.Contains(", With Flash", InfoBar)
+                   Assert.Equal(3, Messages.Count)
+                   For Each Message As String In Messages
+                       Assert.Contains("Metering Mode:" & vbTab & "Average" & vbNewLine, Message)
+                       Assert.Contains("Flash Status:" & vbTab & "Flash Fired" & vbNewLine, Message)
+                   Next
                End Sub)
     End Sub
 

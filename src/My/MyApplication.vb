@@ -32,7 +32,7 @@ Namespace My
                             Case 0
                                 Return "Windows 95"
                             Case 10
-                                If .Version.Revision.ToString() = "2222A" Then
+                                If .Version.Build = 2222 Then
                                     Return "Windows 98 2nd Edition"
                                 Else
                                     Return "Windows 98"
