@@ -470,7 +470,7 @@ Public Class FullscreenForm
 
     Private Sub ProcessSelectedFiles()
         Dim DirectoryName As String
-        Dim CombinedName As String
+        Dim PercentText As String
         Dim i As Integer
         Dim QuitFlag As Boolean = False
         Cursor.Show()
@@ -532,11 +532,11 @@ Public Class FullscreenForm
                             ' Progress counts marked files only. The 3rd of 8 gives 37.5, which
                             ' Math.Round takes to the even 38, and the 1st of 8 gives 12.5, which
                             ' shows as 12.
-                            CombinedName = " (" & CInt(Math.Round((i / MarkedCount) * 100)) & "%)"
+                            PercentText = " (" & CInt(Math.Round((i / MarkedCount) * 100)) & "%)"
                             Select Case ProcessingMode
                                 Case "Copy" ' Copy Operation
                                     TopInfoBar.Text = "Copying File: " & _
-                                    IO.Path.GetFileName(FilteredFiles(j)) & CombinedName
+                                    IO.Path.GetFileName(FilteredFiles(j)) & PercentText
                                     Update()
                                     Sleep(75)
                                     Try
@@ -554,7 +554,7 @@ Public Class FullscreenForm
                                     ' Create Filenames With Greyscale Suffix
 
                                     TopInfoBar.Text = "Converting File: " & _
-                                    IO.Path.GetFileName(FilteredFiles(j)) & CombinedName
+                                    IO.Path.GetFileName(FilteredFiles(j)) & PercentText
                                     Update()
 
                                     ' Go Through Metadata Collection & Transfer Into New Image
@@ -578,7 +578,7 @@ Public Class FullscreenForm
                                     TopInfoBar.ForeColor = Color.Red
                                     TopInfoBar.Text = "Saving File: " & _
                                     IO.Path.GetFileNameWithoutExtension( _
-                                        FilteredFiles(j)) & ProcessingFiletype & CombinedName
+                                        FilteredFiles(j)) & ProcessingFiletype & PercentText
                                     Update()
                                     Sleep(300)
                                     TopInfoBar.ForeColor = Color.White
@@ -608,7 +608,7 @@ Public Class FullscreenForm
                                     End Try
                                     bmp.Dispose()
                                 Case "Converted " & ProcessingFiletype.Substring(1, 1).ToUpper & ProcessingFiletype.Substring(2)
-                                    TopInfoBar.Text = "Converting File: " & IO.Path.GetFileName(FilteredFiles(j)) & CombinedName
+                                    TopInfoBar.Text = "Converting File: " & IO.Path.GetFileName(FilteredFiles(j)) & PercentText
                                     Update()
                                     Sleep(150)
                                     Dim img As Image
@@ -625,7 +625,7 @@ Public Class FullscreenForm
                                     img.Dispose()
 
                                     TopInfoBar.ForeColor = Color.Red
-                                    TopInfoBar.Text = "Saving File: " & Path.GetFileNameWithoutExtension(FilteredFiles(j)) & ProcessingFiletype & CombinedName
+                                    TopInfoBar.Text = "Saving File: " & Path.GetFileNameWithoutExtension(FilteredFiles(j)) & ProcessingFiletype & PercentText
                                     Update()
                                     Sleep(300)
                                     TopInfoBar.ForeColor = Color.White
@@ -1390,10 +1390,10 @@ Public Class FullscreenForm
             Dim SsStr As String = ""
 
             Dim ApStr As String = ""
-            Dim DescIsoStr As String = ""
-            Dim ProgramStr As String = ""
+            Dim FocalLengthStr As String = ""
             Dim FlashStr As String = ""
-            Dim DescStr As String = ""
+            Dim IsoStr As String = ""
+            Dim ShootingModeStr As String = ""
             For Each p As PropertyItem In ImagePictureBox.Image.PropertyItems
                 Dim dblTemp As Double
                 Try
@@ -1485,21 +1485,21 @@ Public Class FullscreenForm
                         Case "829d" ' Aperture
                             ApStr = "@ f/" & Replace((CDbl(BitConverter.ToInt32(p.Value, 0) / (BitConverter.ToInt32(p.Value, 4)))).ToString("0.0"), ".0", "")
                         Case "920a" ' Focal Length
-                            DescIsoStr = FLengthText & (CDbl(BitConverter.ToInt32(p.Value, 0) / _
+                            FocalLengthStr = FLengthText & (CDbl(BitConverter.ToInt32(p.Value, 0) / _
                             (BitConverter.ToInt32(p.Value, 4)))).ToString("0.0mm")
                         Case "8827" ' ISO [Equivalent]
-                            FlashStr = ", ISO " & BitConverter.ToInt16(p.Value, 0).ToString()
+                            IsoStr = ", ISO " & BitConverter.ToInt16(p.Value, 0).ToString()
                         Case "9209" ' Flash Information
                             Select Case BitConverter.ToInt16(p.Value, 0) And 1
-                                Case 1 : ProgramStr = ", With Flash"
-                                Case Else : ProgramStr = ", No Flash"
+                                Case 1 : FlashStr = ", With Flash"
+                                Case Else : FlashStr = ", No Flash"
                             End Select
                         Case "8822" ' Shooting Mode
                             Select Case BitConverter.ToInt16(p.Value, 0)
-                                Case 1 : DescStr = ", M Mode"
-                                Case 2 : DescStr = ", P Mode"
-                                Case 3 : DescStr = ", Av Mode"
-                                Case 4 : DescStr = ", Tv Mode"
+                                Case 1 : ShootingModeStr = ", M Mode"
+                                Case 2 : ShootingModeStr = ", P Mode"
+                                Case 3 : ShootingModeStr = ", Av Mode"
+                                Case 4 : ShootingModeStr = ", Tv Mode"
                             End Select
                         Case Else
                     End Select
@@ -1549,12 +1549,11 @@ Public Class FullscreenForm
             If Not DisableSelectionFeatures AndAlso StatusArray(FileIndex) Then TopInfoBar.Text &= " √"
             ' Bottom Status Bar
             BottomInfoBar.Text = ImagePictureBox.Image.Width & "x" & ImagePictureBox.Image.Height & " Pixels "
-            ' Pieces are joined in this order: SsStr (shutter), ApStr (aperture), DescIsoStr
-            ' (focal length), FlashStr (ISO), ProgramStr (flash), DescStr (shooting mode). SsStr
-            ' ends with a space and the ISO, flash and mode pieces start with a comma, so any
-            ' piece may be empty.
-            Dim StatusString As String = "[" & SsStr & ApStr & DescIsoStr & _
-                        FlashStr & ProgramStr & DescStr & "] "
+            ' Pieces are joined in this order: shutter, aperture, focal length, ISO, flash, shooting
+            ' mode. SsStr ends with a space and the ISO, flash and mode pieces start with a comma, so
+            ' any piece may be empty.
+            Dim StatusString As String = "[" & SsStr & ApStr & FocalLengthStr & _
+                        IsoStr & FlashStr & ShootingModeStr & "] "
             StatusString = Replace(StatusString, vbNullChar, "")
             ' "[] " means none of the tags was found, so nothing is shown rather than empty
             ' brackets.
@@ -1740,9 +1739,9 @@ Public Class FullscreenForm
             ' 1 is DialogResult.OK; only then does the pixel test run.
             If Conf = 1 Then
                 Cursor.Hide()
-                Dim TestLCD2 As New PixelTest
-                TestLCD2.ShowDialog()
-                TestLCD2.Dispose()
+                Dim TestLCDForm As New PixelTest
+                TestLCDForm.ShowDialog()
+                TestLCDForm.Dispose()
                 TopInfoBar.Text = "End Of Test"
                 TopInfoBar.Visible = True
                 Update()
