@@ -230,13 +230,13 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
     Private Sub ShowExifInfo()
 
         Dim Encoding As System.Text.Encoding = System.Text.Encoding.UTF8
-        Dim EXIFstr, EXIFHStr, EXIFVStr, EXIFMediaDescriptionStr As String
+        Dim EXIFstr, EXIFShutterStr, EXIFVStr, EXIFMediaDescriptionStr As String
         Dim EXIFTimeInt, EXIFHeight, EXIFWidth As Integer
-        Dim EXIFflStr As String
+        Dim EXIFSoftwareStr As String
 
         EXIFstr = ""
         EXIFMediaDescriptionStr = ""
-        EXIFflStr = ""
+        EXIFSoftwareStr = ""
 
         'Note The Property Item ID Of Focal Length Is:	920a
         'Note The Property Item ID Of Aperture Is:		829d
@@ -257,19 +257,19 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                             If EXIFVStr = "" Then
                                 Continue For
                             End If
-                            EXIFstr &= "Image Name:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Image Name:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "10f" 'Manufacturer
                             If Trim(Encoding.GetString(Exif.Value)) = "" Then
                                 Continue For
                             End If
-                            EXIFstr &= "Manufacturer:" & Chr(9) & Encoding.GetString(Exif.Value) & vbNewLine
+                            EXIFstr &= "Manufacturer:" & vbTab & Encoding.GetString(Exif.Value) & vbNewLine
 
                         Case "110" 'Camera Model
                             If Trim(Encoding.GetString(Exif.Value)) = "" Then
                                 Continue For
                             End If
-                            EXIFstr &= "Camera Model:" & Chr(9) & Encoding.GetString(Exif.Value) & vbNewLine
+                            EXIFstr &= "Camera Model:" & vbTab & Encoding.GetString(Exif.Value) & vbNewLine
 
                         Case "112" 'Orientation
                             Select Case BitConverter.ToInt16(Exif.Value, 0)
@@ -294,7 +294,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 Case Else
                                     EXIFVStr = "Unknown"
                             End Select
-                            EXIFstr &= "Orientation:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Orientation:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "131" 'Edited With
                             EXIFVStr = Trim(Replace(Encoding.GetString(Exif.Value), vbNullChar, ""))
@@ -304,7 +304,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                             ' Assigned, not appended, so a later tag with this ID replaces an
                             ' earlier one. It is kept apart so it prints after the main fields,
                             ' whatever the tag order.
-                            EXIFflStr = "Edited With:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFSoftwareStr = "Edited With:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "9003" 'Shot Taken
                             If Trim(Encoding.GetString(Exif.Value)) = "" Then
@@ -335,7 +335,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 If EXIFTimeInt = 0 Then EXIFTimeInt = 12
                                 EXIFVStr = EXIFVStr.Substring(0, 11) & EXIFTimeInt & EXIFVStr.Substring(13) & " AM"
                             End If
-                            EXIFstr &= "Date And Time:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Date And Time:" & vbTab & EXIFVStr & vbNewLine
 
 
                         Case "a002" 'Exif (Not Always Accurate) Image Width
@@ -356,74 +356,74 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                             ' not listed falls to Case Else and prints with three decimals, so
                             ' 3/1000 gives "0.003".
                             Select Case EXIFss.ToString("0.00000")
-                                Case "0.00013" : EXIFHStr = "1/8000"
-                                Case "0.00016" : EXIFHStr = "1/6400"
-                                Case "0.00020" : EXIFHStr = "1/5000"
-                                Case "0.00025" : EXIFHStr = "1/4000"
-                                Case "0.00031" : EXIFHStr = "1/3200"
-                                Case "0.00040" : EXIFHStr = "1/2500"
-                                Case "0.00050" : EXIFHStr = "1/2000"
-                                Case "0.00063" : EXIFHStr = "1/1600"
-                                Case "0.00080" : EXIFHStr = "1/1250"
-                                Case "0.00100" : EXIFHStr = "1/1000"
-                                Case "0.00125" : EXIFHStr = "1/800"
-                                Case "0.00156" : EXIFHStr = "1/640"
-                                Case "0.00200" : EXIFHStr = "1/500"
-                                Case "0.00250" : EXIFHStr = "1/400"
-                                Case "0.00313" : EXIFHStr = "1/320"
-                                Case "0.00400" : EXIFHStr = "1/250"
-                                Case "0.00500" : EXIFHStr = "1/200"
-                                Case "0.00625" : EXIFHStr = "1/160"
-                                Case "0.00800" : EXIFHStr = "1/125"
-                                Case "0.01000" : EXIFHStr = "1/100"
-                                Case "0.01250" : EXIFHStr = "1/80"
-                                Case "0.01667" : EXIFHStr = "1/60"
-                                Case "0.02000" : EXIFHStr = "1/50"
-                                Case "0.02500" : EXIFHStr = "1/40"
-                                Case "0.03333" : EXIFHStr = "1/30"
-                                Case "0.04000" : EXIFHStr = "1/25"
-                                Case "0.05000" : EXIFHStr = "1/20"
-                                Case "0.06667" : EXIFHStr = "1/15"
-                                Case "0.07692" : EXIFHStr = "1/13"
-                                Case "0.10000" : EXIFHStr = "1/10"
-                                Case "0.12500" : EXIFHStr = "1/8"
-                                Case "0.16667" : EXIFHStr = "1/6"
-                                Case "0.20000" : EXIFHStr = "1/5"
-                                Case "0.25000" : EXIFHStr = "1/4"
-                                Case "0.33333" : EXIFHStr = "1/3"
-                                Case "0.40000" : EXIFHStr = "0.4"
-                                Case "0.50000" : EXIFHStr = "0.5"
-                                Case "0.60000" : EXIFHStr = "0.6"
-                                Case "0.80000" : EXIFHStr = "0.8"
-                                Case "1.00000" : EXIFHStr = "1"
-                                Case "1.30000" : EXIFHStr = "1.3"
-                                Case "1.60000" : EXIFHStr = "1.6"
-                                Case "2.00000" : EXIFHStr = "2"
-                                Case "2.50000" : EXIFHStr = "2.5"
-                                Case "3.20000" : EXIFHStr = "3.2"
-                                Case "4.00000" : EXIFHStr = "4"
-                                Case "5.00000" : EXIFHStr = "5"
-                                Case "6.00000" : EXIFHStr = "6"
-                                Case "8.00000" : EXIFHStr = "8"
-                                Case "10.00000" : EXIFHStr = "10"
-                                Case "13.00000" : EXIFHStr = "13"
-                                Case "15.00000" : EXIFHStr = "15"
-                                Case "20.00000" : EXIFHStr = "20"
-                                Case "25.00000" : EXIFHStr = "25"
-                                Case "30.00000" : EXIFHStr = "30"
+                                Case "0.00013" : EXIFShutterStr = "1/8000"
+                                Case "0.00016" : EXIFShutterStr = "1/6400"
+                                Case "0.00020" : EXIFShutterStr = "1/5000"
+                                Case "0.00025" : EXIFShutterStr = "1/4000"
+                                Case "0.00031" : EXIFShutterStr = "1/3200"
+                                Case "0.00040" : EXIFShutterStr = "1/2500"
+                                Case "0.00050" : EXIFShutterStr = "1/2000"
+                                Case "0.00063" : EXIFShutterStr = "1/1600"
+                                Case "0.00080" : EXIFShutterStr = "1/1250"
+                                Case "0.00100" : EXIFShutterStr = "1/1000"
+                                Case "0.00125" : EXIFShutterStr = "1/800"
+                                Case "0.00156" : EXIFShutterStr = "1/640"
+                                Case "0.00200" : EXIFShutterStr = "1/500"
+                                Case "0.00250" : EXIFShutterStr = "1/400"
+                                Case "0.00313" : EXIFShutterStr = "1/320"
+                                Case "0.00400" : EXIFShutterStr = "1/250"
+                                Case "0.00500" : EXIFShutterStr = "1/200"
+                                Case "0.00625" : EXIFShutterStr = "1/160"
+                                Case "0.00800" : EXIFShutterStr = "1/125"
+                                Case "0.01000" : EXIFShutterStr = "1/100"
+                                Case "0.01250" : EXIFShutterStr = "1/80"
+                                Case "0.01667" : EXIFShutterStr = "1/60"
+                                Case "0.02000" : EXIFShutterStr = "1/50"
+                                Case "0.02500" : EXIFShutterStr = "1/40"
+                                Case "0.03333" : EXIFShutterStr = "1/30"
+                                Case "0.04000" : EXIFShutterStr = "1/25"
+                                Case "0.05000" : EXIFShutterStr = "1/20"
+                                Case "0.06667" : EXIFShutterStr = "1/15"
+                                Case "0.07692" : EXIFShutterStr = "1/13"
+                                Case "0.10000" : EXIFShutterStr = "1/10"
+                                Case "0.12500" : EXIFShutterStr = "1/8"
+                                Case "0.16667" : EXIFShutterStr = "1/6"
+                                Case "0.20000" : EXIFShutterStr = "1/5"
+                                Case "0.25000" : EXIFShutterStr = "1/4"
+                                Case "0.33333" : EXIFShutterStr = "1/3"
+                                Case "0.40000" : EXIFShutterStr = "0.4"
+                                Case "0.50000" : EXIFShutterStr = "0.5"
+                                Case "0.60000" : EXIFShutterStr = "0.6"
+                                Case "0.80000" : EXIFShutterStr = "0.8"
+                                Case "1.00000" : EXIFShutterStr = "1"
+                                Case "1.30000" : EXIFShutterStr = "1.3"
+                                Case "1.60000" : EXIFShutterStr = "1.6"
+                                Case "2.00000" : EXIFShutterStr = "2"
+                                Case "2.50000" : EXIFShutterStr = "2.5"
+                                Case "3.20000" : EXIFShutterStr = "3.2"
+                                Case "4.00000" : EXIFShutterStr = "4"
+                                Case "5.00000" : EXIFShutterStr = "5"
+                                Case "6.00000" : EXIFShutterStr = "6"
+                                Case "8.00000" : EXIFShutterStr = "8"
+                                Case "10.00000" : EXIFShutterStr = "10"
+                                Case "13.00000" : EXIFShutterStr = "13"
+                                Case "15.00000" : EXIFShutterStr = "15"
+                                Case "20.00000" : EXIFShutterStr = "20"
+                                Case "25.00000" : EXIFShutterStr = "25"
+                                Case "30.00000" : EXIFShutterStr = "30"
                                 Case Else
                                     EXIFss = (BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))
-                                    EXIFHStr = EXIFss.ToString("0.000")
+                                    EXIFShutterStr = EXIFss.ToString("0.000")
                             End Select
-                            EXIFstr &= "Shutter Speed:" & Chr(9) & EXIFHStr & " sec" & vbNewLine
+                            EXIFstr &= "Shutter Speed:" & vbTab & EXIFShutterStr & " sec" & vbNewLine
 
                         Case "829d" 'Aperture
                             ' A whole number loses its ".0": 8/1 gives "8.0" and then "f/8", while
                             ' 28/10 gives "f/2.8".
-                            EXIFstr &= "Aperture Size:" & Chr(9) & "f/" & Replace((((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.0")), ".0", "") & vbNewLine
+                            EXIFstr &= "Aperture Size:" & vbTab & "f/" & Replace((((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.0")), ".0", "") & vbNewLine
 
                         Case "8827" 'ISO Rating Equivalent
-                            EXIFstr &= "ISO Equivalent:" & Chr(9) & (BitConverter.ToInt16(Exif.Value, 0)).ToString & vbNewLine
+                            EXIFstr &= "ISO Equivalent:" & vbTab & (BitConverter.ToInt16(Exif.Value, 0)).ToString & vbNewLine
 
                         Case "8822" 'Program Mode Selected
                             Select Case BitConverter.ToInt16(Exif.Value, 0)
@@ -446,11 +446,11 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 Case Else
                                     EXIFVStr = "Unknown"
                             End Select
-                            EXIFstr &= "Program Mode:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Program Mode:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "9204" 'Exposure Bias
                             ' Read as a signed rational, so -2/3 prints as "-0.67".
-                            EXIFstr &= "Exposure Bias:" & Chr(9) & ((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.00") & vbNewLine
+                            EXIFstr &= "Exposure Bias:" & vbTab & ((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.00") & vbNewLine
 
                         Case "9207" 'Metering Mode
                             Select Case BitConverter.ToInt16(Exif.Value, 0)
@@ -469,7 +469,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 Case Else
                                     EXIFVStr = "Unknown"
                             End Select
-                            EXIFstr &= "Metering Mode:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Metering Mode:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "9208" 'White Balance
                             Select Case BitConverter.ToInt16(Exif.Value, 0)
@@ -496,7 +496,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 Case Else
                                     EXIFVStr = "Unknown"
                             End Select
-                            EXIFstr &= "White Balance:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "White Balance:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "9209" 'Flash Status
                             ' Bit 0 is the flash firing and bits 1-2 the strobe return; the
@@ -512,12 +512,12 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                                 Case Else
                                     EXIFVStr = "No Flash Fired"
                             End Select
-                            EXIFstr &= "Flash Status:" & Chr(9) & EXIFVStr & vbNewLine
+                            EXIFstr &= "Flash Status:" & vbTab & EXIFVStr & vbNewLine
 
                         Case "920a" 'Focal Length
                             ' The letters in the format string are literal, so 50/1 prints
                             ' "50.0mm".
-                            EXIFstr &= "Focal Length:" & Chr(9) & ((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.0mm") & vbNewLine
+                            EXIFstr &= "Focal Length:" & vbTab & ((BitConverter.ToInt32(Exif.Value, 0)) / (BitConverter.ToInt32(Exif.Value, 4))).ToString("0.0mm") & vbNewLine
 
                         'Beginning Of Much Less Essential Information:
 
@@ -533,7 +533,7 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
                             If EXIFVStr <> "" Then
                                 ' Assigned, not appended, so only the last description tag is
                                 ' shown, and it always prints last.
-                                EXIFMediaDescriptionStr = "Description:" & Chr(9) & EXIFVStr & vbNewLine
+                                EXIFMediaDescriptionStr = "Description:" & vbTab & EXIFVStr & vbNewLine
                             End If
 
                     End Select
@@ -549,10 +549,10 @@ Partial Public Class MainForm : Inherits System.Windows.Forms.Form
             Else
                 ' The size line needs both dimensions to be nonzero.
                 If EXIFWidth * EXIFHeight <> 0 Then
-                    EXIFstr = "Image Size:" & Chr(9) & EXIFWidth.ToString & "x" & EXIFHeight.ToString & vbNewLine & EXIFstr
+                    EXIFstr = "Image Size:" & vbTab & EXIFWidth.ToString & "x" & EXIFHeight.ToString & vbNewLine & EXIFstr
                 End If
-                If EXIFflStr <> "" Then
-                    EXIFstr &= EXIFflStr
+                If EXIFSoftwareStr <> "" Then
+                    EXIFstr &= EXIFSoftwareStr
                 End If
                 If EXIFMediaDescriptionStr <> "" Then
                     EXIFstr &= EXIFMediaDescriptionStr
