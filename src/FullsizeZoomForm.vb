@@ -16,7 +16,7 @@ Public Class FullsizeZoomForm
         Dim ExifImageY As Integer
         Dim ExifDescription As String = ""
         Dim ExifSoftware As String = ""
-        Dim ExifSceneString As String = ""
+        Dim ExifTitle As String = ""
 
         ' Unregistered users get the nag message and no EXIF text.
         If MainForm.RegisteredVersion = True Then
@@ -86,23 +86,23 @@ Public Class FullsizeZoomForm
                             If Trim(encoding.GetString(pi.Value)) = "" Then
                                 'do nothing
                             Else
-                                Dim SVD As String = encoding.GetString(pi.Value)
+                                Dim ShotTaken As String = encoding.GetString(pi.Value)
                                 ' EXIF stores "YYYY:MM:DD HH:MM:SS". Both layouts rebuild the ten
                                 ' date characters and then append the rest from index 10, so the
                                 ' hour stays at index 11-12 for the next step.
-                                If MainForm.UKDateFormat Then SVD = SVD.Substring(8, 2) & "/" & SVD.Substring(5, 2) & "/" & SVD.Substring(0, 4) & SVD.Substring(10) Else SVD = SVD.Substring(5, 2) & "/" & SVD.Substring(8, 2) & "/" & SVD.Substring(0, 4) & SVD.Substring(10)
+                                If MainForm.UKDateFormat Then ShotTaken = ShotTaken.Substring(8, 2) & "/" & ShotTaken.Substring(5, 2) & "/" & ShotTaken.Substring(0, 4) & ShotTaken.Substring(10) Else ShotTaken = ShotTaken.Substring(5, 2) & "/" & ShotTaken.Substring(8, 2) & "/" & ShotTaken.Substring(0, 4) & ShotTaken.Substring(10)
                                 ' Hour 15 becomes "3 ... PM", 12 stays "12 ... PM", 09 becomes "9
                                 ' ... AM". The leading zero is lost because the hour goes through
                                 ' an Integer.
-                                Dim SVD1 As Integer = Convert.ToInt32(SVD.Substring(11, 2))
-                                If SVD1 >= 12 Then
-                                    If SVD1 > 12 Then SVD1 = SVD1 - 12
-                                    SVD = SVD.Substring(0, 11) & SVD1 & SVD.Substring(13) & " PM"
+                                Dim ShotHour As Integer = Convert.ToInt32(ShotTaken.Substring(11, 2))
+                                If ShotHour >= 12 Then
+                                    If ShotHour > 12 Then ShotHour = ShotHour - 12
+                                    ShotTaken = ShotTaken.Substring(0, 11) & ShotHour & ShotTaken.Substring(13) & " PM"
                                 Else
-                                    If SVD1 = 0 Then SVD1 = 12
-                                    SVD = SVD.Substring(0, 11) & SVD1 & SVD.Substring(13) & " AM"
+                                    If ShotHour = 0 Then ShotHour = 12
+                                    ShotTaken = ShotTaken.Substring(0, 11) & ShotHour & ShotTaken.Substring(13) & " AM"
                                 End If
-                                ExifDescription &= "Date And Time:" & vbTab & SVD & vbNewLine
+                                ExifDescription &= "Date And Time:" & vbTab & ShotTaken & vbNewLine
                             End If
                         Case &HA002  '****Image width (pixels)
                             ' Width and height are kept aside and only added at the end, when both
@@ -330,7 +330,7 @@ Public Class FullsizeZoomForm
                             If MyString = "" Then
                                 'do nothing
                             Else
-                                ExifSceneString = "Description:" & vbTab & MyString & vbNewLine
+                                ExifTitle = "Description:" & vbTab & MyString & vbNewLine
                             End If
                     End Select
                 Catch
@@ -350,7 +350,7 @@ Public Class FullsizeZoomForm
                 If ExifImageX * ExifImageY <> 0 Then ExifDescription = "Image Size:" & vbTab &
                 ExifImageX.ToString & "x" & ExifImageY.ToString & vbNewLine & ExifDescription
                 If ExifSoftware <> "" Then ExifDescription &= ExifSoftware
-                If ExifSceneString <> "" Then ExifDescription &= ExifSceneString
+                If ExifTitle <> "" Then ExifDescription &= ExifTitle
             End If
             MsgBox(ExifDescription, MsgBoxStyle.OkOnly, "Exif Info:")
         Else
