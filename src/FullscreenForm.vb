@@ -889,7 +889,7 @@ Public Class FullscreenForm
                             ' "0.00400" and shown as "1/250". Integer / Integer in VB yields a
                             ' Double, so a zero denominator gives infinity or NaN rather than an
                             ' exception.
-                            dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                            dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                             ' Matching uses the value rounded to five decimals, so 1/60
                             ' (0.016666…) matches "0.01667". Values with no label fall to Case
                             ' Else and show three decimals, so 1/12 shows "0.083".
@@ -950,12 +950,12 @@ Public Class FullscreenForm
                                 Case "25.00000" : SsStr = "25"
                                 Case "30.00000" : SsStr = "30"
                                 Case Else
-                                    dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                                    dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                                     SsStr = dblTemp.ToString("0.000")
                             End Select
                             Output &= "Shutter Speed:" & vbTab & SsStr & " sec" & vbNewLine
                         Case "829d" ' Aperture
-                            dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                            dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                             ' Removing ".0" turns f/4.0 into "f/4", while f/5.6 is unchanged.
                             Output &= "Aperture Size:" & vbTab & "f/" & Replace(dblTemp.ToString("0.0"), ".0", "") & vbNewLine
                         Case "8827" ' ISO [Equivalent]
@@ -976,7 +976,7 @@ Public Class FullscreenForm
                         Case "9204" ' Exposure Bias
                             ' Exposure bias is signed, and ToInt32 reads it as signed, so -2 over
                             ' 3 shows "-0.67".
-                            dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                            dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                             Output &= "Exposure Bias:" & vbTab & dblTemp.ToString("0.00") & vbNewLine
                         Case "9207" ' Metering Mode
                             Select Case BitConverter.ToInt16(p.Value, 0)
@@ -1013,7 +1013,7 @@ Public Class FullscreenForm
                             End Select
                             Output &= "Flash Status:" & vbTab & GenString & vbNewLine
                         Case "920a" ' Focal Length
-                            dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                            dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                             Output &= "Focal Length:" & vbTab & dblTemp.ToString("0.0mm") & vbNewLine
                         Case "9c9b" ' Description
                             GenString = Trim(Replace(EncodingType.GetString(p.Value), vbNullChar, ""))
@@ -1420,7 +1420,7 @@ Public Class FullscreenForm
                                 SubTextField = Replace(" [Taken " & DateTakenStr & "] ", vbNullChar, "")
                             End If
                         Case "829a" ' Shutter Speed
-                            dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                            dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                             Select Case dblTemp.ToString("0.00000")
                                 Case "0.00013" : SsStr = "1/8000"
                                 Case "0.00016" : SsStr = "1/6400"
@@ -1478,15 +1478,15 @@ Public Class FullscreenForm
                                 Case "25.00000" : SsStr = "25"
                                 Case "30.00000" : SsStr = "30"
                                 Case Else
-                                    dblTemp = CDbl(BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4))
+                                    dblTemp = BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)
                                     SsStr = dblTemp.ToString("0.000")
                             End Select
                             SsStr &= " sec "
                         Case "829d" ' Aperture
-                            ApStr = "@ f/" & Replace((CDbl(BitConverter.ToInt32(p.Value, 0) / (BitConverter.ToInt32(p.Value, 4)))).ToString("0.0"), ".0", "")
+                            ApStr = "@ f/" & Replace((BitConverter.ToInt32(p.Value, 0) / BitConverter.ToInt32(p.Value, 4)).ToString("0.0"), ".0", "")
                         Case "920a" ' Focal Length
-                            FocalLengthStr = FLengthText & (CDbl(BitConverter.ToInt32(p.Value, 0) / _
-                            (BitConverter.ToInt32(p.Value, 4)))).ToString("0.0mm")
+                            FocalLengthStr = FLengthText & (BitConverter.ToInt32(p.Value, 0) / _
+                            BitConverter.ToInt32(p.Value, 4)).ToString("0.0mm")
                         Case "8827" ' ISO [Equivalent]
                             IsoStr = ", ISO " & BitConverter.ToInt16(p.Value, 0).ToString()
                         Case "9209" ' Flash Information

@@ -26,7 +26,7 @@ Partial Public Class MainForm
             End If
             ' This is an exact Double comparison. 1680/1050 and 1920/1200 divide to the same
             ' Double as the literal 1.6 and pass, while 1920/1080 (1.777...) fails.
-            WideLCD = CDbl(ScreenWidth / ScreenHeight) = 1.6   ' Boolean test for compatibility with LCDs supporting a widescreen format of 16:10
+            WideLCD = (ScreenWidth / ScreenHeight) = 1.6   ' Boolean test for compatibility with LCDs supporting a widescreen format of 16:10
             ' This mode keeps the designer size and layout and only changes the info bar.
             If ScreenWidth = 1280 And ScreenHeight = 1024 Then
                 VideoMode = "Supported"
@@ -53,7 +53,7 @@ Partial Public Class MainForm
             ' Math.Round rounds halves to even by default. 1280/1024 = 1.25 becomes 1.2 and
             ' DisplayARInt 12 (5:4); 1024/768 gives 13, 1680/1050 gives 16, and 1920/1080 gives
             ' 18, which falls to Case Else.
-            DisplayAR = Math.Round((CDbl(ScreenWidth / ScreenHeight)), 1) ' Value of 1.5, ..., 1.6, ..., 1.7, ..., 2.0, ..., 2.8
+            DisplayAR = Math.Round(ScreenWidth / ScreenHeight, 1) ' Value of 1.5, ..., 1.6, ..., 1.7, ..., 2.0, ..., 2.8
             DisplayARInt = CInt(DisplayAR * 10)
             Select Case DisplayARInt
                 Case 12

@@ -569,7 +569,6 @@ Partial Public Class MainForm
 
     Private Sub RenderCurrentImage()
         If ImagePictureBox.Image IsNot Nothing Then ImagePictureBox.Image.Dispose() : ImagePictureBox.Image = Nothing
-        Dim CurrentFileInfo As FileInfo
         If GreyScaleMode = True Then
             Dim GreyBitmap As Bitmap
             Dim GreyGraphics As Graphics
@@ -636,8 +635,7 @@ Partial Public Class MainForm
             Case 200 : ImageSizeLabel.Text &= " [2:1]"
             Case 235 : ImageSizeLabel.Text &= " [2.35:1]"
         End Select
-        CurrentFileInfo = New FileInfo(CurrentFile)
-        FileSizeLabel.Text = FormatBytes(CurrentFileInfo.Length)
+        FileSizeLabel.Text = FormatBytes(New FileInfo(CurrentFile).Length)
         ProgressBar1.Value = CInt(Math.Round((FileIndex + 1) / (MaxIndex + 1) * 100))
         If MaxFormSize = True Then
             ImagePercent = "  " & ProgressBar1.Value & "%"

@@ -630,11 +630,9 @@ Partial Public Class MainForm
         ' another.
         For Each Item As PropertyItem In ImagePictureBox.Image.PropertyItems
             Try
-                Dim ItemId As Integer = Item.Id
                 ' ToString("x") gives lowercase hex with no padding, so tag 0x0110 (272) compares
                 ' as "110".
-                Dim HexId As String = ItemId.ToString("x")
-                If HexId = "110" AndAlso Trim(TextEncoding.GetString(Item.Value)) <> "" Then
+                If Item.Id.ToString("x") = "110" AndAlso Trim(TextEncoding.GetString(Item.Value)) <> "" Then
                     ModelText = ModelText & "Camera Model: " & TextEncoding.GetString(Item.Value)
                 End If
             Catch ex As Exception
