@@ -496,10 +496,10 @@ Public Class FullscreenForm
                 ProcessingDialogue.BackColor = MainForm.BackColor
                 ProcessingDialogue.DescriptionTextbox.BackColor = MainForm.BackColor
 
-                ' 1 is DialogResult.OK; any other result leaves the files untouched.
+                ' Only OK goes on; any other result leaves the files untouched.
                 Conf = ProcessingDialogue.ShowDialog()
                 ProcessingDialogue.Dispose()
-                If Conf = 1 Then
+                If Conf = DialogResult.OK Then
 
                     Cursor.Hide()
                     ' Substring from the last separator keeps that separator, so RootPath
@@ -687,7 +687,7 @@ Public Class FullscreenForm
 
                         ' The viewer then moves to the output folder. The new listing keeps only
                         ' files ending in ProcessingFiletype; with none, the window opens nothing.
-                        If Conf = 1 Then
+                        If Conf = DialogResult.OK Then
                             Cursor.Show()
                             Update()
                             OpenNewFolderFS = True
@@ -1736,8 +1736,8 @@ Public Class FullscreenForm
             TestLCDMsg.DescriptionLabel.BackColor = MainForm.BackColor
             Conf = TestLCDMsg.ShowDialog()
             TestLCDMsg.Dispose()
-            ' 1 is DialogResult.OK; only then does the pixel test run.
-            If Conf = 1 Then
+            ' The pixel test runs only on OK.
+            If Conf = DialogResult.OK Then
                 Cursor.Hide()
                 Dim TestLCDForm As New PixelTest
                 TestLCDForm.ShowDialog()

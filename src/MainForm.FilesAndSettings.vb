@@ -64,7 +64,7 @@ Partial Public Class MainForm
         End If
 
         With fileop
-            .wFunc = 3 'FO_DELETE
+            .wFunc = FO_DELETE
             .pFrom = sPath & Chr(0)
             .pTo = Chr(0)
             .fFlags = FileOperationFlags.FOF_ALLOWUNDO Or _

@@ -411,11 +411,10 @@ Partial Public Class MainForm
                 ProcessDialog = New ProcessingDialog()
                 ProcessDialog.BackColor = BackColor
                 ProcessDialog.DescriptionTextbox.BackColor = BackColor
-                ' A result of 1 is DialogResult.OK, and any other way of closing the dialog skips
-                ' processing.
+                ' Only OK goes on; any other way of closing the dialog skips processing.
                 Conf = CInt(ProcessDialog.ShowDialog())
                 ProcessDialog.Dispose()
-                If Conf = 1 Then
+                If Conf = DialogResult.OK Then
                     LockTask()
                     ' Substring from LastIndexOf keeps the separator. RootPath "C:\Photos\Trip"
                     ' with mode "Copy" appends "\Trip [Copy]" after MyPicturesFolder & CopyFolder.
@@ -584,7 +583,7 @@ Partial Public Class MainForm
                         ReportDialog.Dispose()
                         ' On OK, the viewer closes the current image and reopens on the first
                         ' matching file in the destination folder.
-                        If Conf = 1 Then
+                        If Conf = DialogResult.OK Then
                             FormImageClose()
                             RootPath = DestinationFolder.TrimEnd(Path.DirectorySeparatorChar)
                             ' A three-character extension pattern also matches longer extensions,
