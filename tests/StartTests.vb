@@ -1,7 +1,7 @@
 Imports Picture_Viewer_Pro
 
 ''' <summary>
-''' Jobs 1, 2 and 27: the start, the trial nag, a start with a file, and the licence check.
+''' The start, the trial nag, a start with a file, and the licence check.
 ''' </summary>
 Public Class StartTests
 

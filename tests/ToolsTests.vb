@@ -1,8 +1,8 @@
 Imports Picture_Viewer_Pro
 
 ''' <summary>
-''' Jobs 6, 9, 18-23, 25 and 26: slideshows, delete, processing, wallpaper, mail, Explorer, the
-''' dead pixel test, the calendar, help and the crash report.
+''' Slideshows, delete, processing, wallpaper, mail, Explorer, the dead pixel test, the calendar,
+''' help and the crash report.
 ''' </summary>
 Public Class ToolsTests
 

@@ -1,8 +1,8 @@
 Imports Picture_Viewer_Pro
 
 ''' <summary>
-''' Jobs 3-5, 10, 12-17: opening, stepping through and closing a folder, fullscreen, the zoom view,
-''' the display options and the info the window shows.
+''' Opening, stepping through and closing a folder, fullscreen, the zoom view, the display options
+''' and the info the window shows.
 ''' </summary>
 Public Class ViewingTests
 
