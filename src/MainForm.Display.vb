@@ -14,7 +14,7 @@ Partial Public Class MainForm
         ReadAndSetDateFormat()
         CheckRegStatusAndNag()
         If ExitProgramFlag = False Then
-            MaxFormSize = False ' Reset here for Resolution Split Attempt 2
+            MaxFormSize = False ' Reset here for the resolution split
             Dim DisplayBounds As New Rectangle
             DisplayBounds = Screen.PrimaryScreen.Bounds
             ScreenWidth = DisplayBounds.Width
@@ -490,7 +490,7 @@ Partial Public Class MainForm
 
     Private Sub ExploreFolder()
         ' The quotes keep a folder path with spaces as one argument to Explorer.
-        Dim p1 As Process = Process.Start("explorer.exe", """" & RootPath & """") ' Pass fully qualified root path
+        Process.Start("explorer.exe", """" & RootPath & """") ' Pass fully qualified root path
     End Sub
 
     Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click

@@ -344,7 +344,6 @@ Partial Public Class MainForm
 #End Region
 
     Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        Dim senderControl As Control = DirectCast(sender, Control)
         ' Toggle size state.
         If Me.WindowState = FormWindowState.Maximized Then
             Me.WindowState = FormWindowState.Normal
