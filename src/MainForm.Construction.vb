@@ -1,7 +1,6 @@
 #Region " Class Imports "
 
 Imports System.Drawing.Imaging
-Imports Microsoft.Office.Interop
 
 #End Region
 

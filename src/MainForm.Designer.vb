@@ -1,15 +1,3 @@
-Imports System.Drawing.Drawing2D
-Imports System.ComponentModel
-Imports System.Threading 'necessary for accessing threading class
-Imports System.Drawing.Printing
-Imports System.Security.Cryptography
-Imports System.Math
-Imports System.IO
-Imports System
-Imports Microsoft.VisualBasic
-Imports Outlook = Microsoft.Office.Interop.Outlook
-
-
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 

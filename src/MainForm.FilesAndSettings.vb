@@ -1,7 +1,5 @@
 Imports System.IO
-Imports System.Text
 Imports System.Drawing.Imaging
-Imports Microsoft.Win32
 
 Partial Public Class MainForm
     Inherits Form

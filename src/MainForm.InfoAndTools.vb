@@ -1,7 +1,4 @@
-Imports System.Object
-Imports System.Runtime.InteropServices
 Imports System.Drawing.Imaging
-Imports System.Text
 Imports System.IO
 
 

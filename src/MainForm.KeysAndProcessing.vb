@@ -1,10 +1,6 @@
 Imports System.IO
-Imports System.Security.Cryptography
-Imports Microsoft.Win32
-Imports System.Runtime.InteropServices
 Imports System.Text
 Imports System.Drawing.Imaging
-Imports System.Drawing.Drawing2D
 
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form

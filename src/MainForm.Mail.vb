@@ -1,19 +1,3 @@
-Imports System
-Imports Microsoft.Win32
-Imports Microsoft.VisualBasic.FileIO.FileSystem
-Imports Picture_Viewer_Pro.My.Resources
-Imports System.Windows.Forms
-Imports System.IntPtr
-Imports System.Windows.Forms.Control
-Imports System.Net.WebClient
-Imports System.Drawing.Drawing2D
-Imports System.Windows.Forms.ToolBarButton
-Imports System.Windows.Forms.ToolBar
-Imports System.Drawing.Imaging
-Imports System.Diagnostics.Process
-Imports System.Runtime.Serialization.Formatters.Binary
-Imports System.Windows.Forms.SaveFileDialog
-Imports System.Windows.Forms.OpenFileDialog
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Partial Public Class MainForm

@@ -1,10 +1,5 @@
-Imports System.Reflection
 Imports System.IO
-Imports System.Threading
 Imports Microsoft.Win32
-Imports System.Drawing.Imaging
-Imports Outlook = Microsoft.Office.Interop.Outlook
-Imports System.Security.Cryptography
 
 
 Partial Public Class MainForm

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Sets MainForm.ProcessingMode and ProcessingFiletype for the main window to read after the dialog
 ''' closes.

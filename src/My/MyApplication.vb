@@ -1,7 +1,3 @@
-Imports Microsoft.VisualBasic.ApplicationServices
-Imports Microsoft.VisualBasic.Logging
-Imports System.Windows.Forms
-
 Namespace My
 
     Partial Friend Class MyApplication
